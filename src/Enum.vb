@@ -176,3 +176,63 @@ Public Structure structForcKrd
     Dim xkrd As Single
     Dim typ As String
 End Structure
+''' <summary>
+''' top is 1 and bottom is 2, so loops run top To bottom and KRVTAB reads 1 as top.
+''' </summary>
+Public Enum enumEdge
+    top = 1
+    bottom = 2
+End Enum
+Public Enum enumDialogStatus
+    eBreak
+    eNext
+    ePrevious
+End Enum
+Public Enum enumElement
+    eBetongElement
+End Enum
+Public Enum enumGraphics
+    eBeam
+    eCurtailmentDiagram
+    eSection
+    eMomentDiagram
+    eMomentTvarDiagram
+    eTvarkraftDiagram
+    eNedbojningDiagram
+    ePrinter
+    ePrintCurtailment
+End Enum
+''' <summary>
+''' LTB is web crushing (livtryckbrott): VEd above VRd,max.
+''' </summary>
+Public Enum enumAsvFmStatusCode
+    Ok
+    LTB
+End Enum
+Public Enum enumDiagramTyp
+    eas
+    emoment
+    etvarkraft
+    enedbojning
+End Enum
+Public Enum enumFarg
+    eBlack
+    eWhite
+    eRed
+    eGreen
+    eBlue
+    eMagenta
+    eGray
+    eLightGray
+    eYellow
+End Enum
+Public Enum enumAlignHorizontalText
+    eLeft
+    eCenter
+    eRight
+End Enum
+Public Enum enumAlignVerticalText
+    eTop
+    eCenter
+    eBottom
+End Enum

@@ -35,22 +35,57 @@ Public Class clsSection
         End Get
     End Property
 
+    ''' <summary>
+    ''' Sets Geometri from the dimensions. A slab is taken per metre of width; a rectangle has no
+    ''' flanges.
+    ''' </summary>
     Public Sub GenSection()
-        Throw New NotImplementedException()
+        With Geometri
+            .h = h.num : .bw = bw.num
+            .bfok = bfok.num : .tfok = tfok.num : .tsok = tsok.num
+            .bfuk = bfuk.num : .tfuk = tfuk.num : .tsuk = tsuk.num
+            Select Case Typ
+                Case enumTvarSnittsTyper.eplatta, enumTvarSnittsTyper.eRegtangulart
+                    If Typ = enumTvarSnittsTyper.eplatta Then .bw = 1
+                    .bfok = 0 : .tfok = 0 : .tsok = 0 : .bfuk = 0 : .tfuk = 0 : .tsuk = 0
+            End Select
+        End With
     End Sub
 
     ''' <summary>
     ''' The width at depth z from the top edge of a section of type typ.
     ''' </summary>
     Public Shared Function Bredd(ByVal typ As enumTvarSnittsTyper, ByRef g As typeSectionGeometry, ByVal z As Single) As Single
-        Throw New NotImplementedException()
+        ' A flange of width bf and thickness tf meets the web bw through a haunch of depth ts; a
+        ' flange width of 0 means none.
+        Dim bok As Single = If(g.bfok > 0, g.bfok, g.bw)
+        Dim buk As Single = If(g.bfuk > 0, g.bfuk, g.bw)
+        If z < 0 Or z > g.h Then Return 0
+        If z <= g.tfok Then Return bok
+        If z < g.tfok + g.tsok Then Return bok + (g.bw - bok) * (z - g.tfok) / g.tsok
+        If z >= g.h - g.tfuk Then Return buk
+        If z > g.h - g.tfuk - g.tsuk Then Return buk + (g.bw - buk) * (g.h - g.tfuk - z) / g.tsuk
+        Return g.bw
     End Function
 
     ''' <summary>
     ''' Area A, centroid depth zTp from the top edge and second moment Iy about the centroid.
     ''' </summary>
     Public Shared Sub Tvarsnittsdata(ByVal typ As enumTvarSnittsTyper, ByRef g As typeSectionGeometry, ByRef A As Single, ByRef zTp As Single, ByRef Iy As Single)
-        Throw New NotImplementedException()
+        ' Midpoint sums over 1000 strips; each strip adds its own b·dz³/12.
+        Const NSTRIP As Integer = 1000
+        Dim dz As Double = g.h / NSTRIP
+        Dim sA, sS, sI, z, b As Double
+        For i As Integer = 0 To NSTRIP - 1
+            z = (i + 0.5) * dz
+            b = Bredd(typ, g, CSng(z))
+            sA += b * dz
+            sS += b * dz * z
+            sI += b * dz * z * z + b * dz ^ 3 / 12
+        Next
+        A = CSng(sA)
+        zTp = If(sA > 0, CSng(sS / sA), 0)
+        Iy = CSng(sI - sA * zTp * zTp)
     End Sub
 
     Public Sub Report()

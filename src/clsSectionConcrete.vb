@@ -10,7 +10,12 @@ Public Class clsSectionConcrete
     Public Concrete As clsBetong
 
     Public Shared Function AsvFmStatusCode(ByVal code As enumAsvFmStatusCode) As String
-        Throw New NotImplementedException()
+        Select Case code
+            Case enumAsvFmStatusCode.Ok
+                Return "OK"
+            Case Else
+                Return "Livtryckbrott: tvärkraften är större än VRd,max"
+        End Select
     End Function
 
 End Class

@@ -88,20 +88,82 @@ Public Class clsSection
         Iy = CSng(sI - sA * zTp * zTp)
     End Sub
 
-    Public Sub Report()
-        Throw New NotImplementedException()
+    ''' <summary>The type last stored in the input, so that Modifierad_SetIndataParam sees a change.</summary>
+    Private m_TypSparad As enumTvarSnittsTyper
+
+    ''' <summary>
+    ''' A rectangle 0.5 × 0.3 m without flanges, E 33 GPa.
+    ''' </summary>
+    Public Sub New()
+        h.num = 0.5F
+        bw.num = 0.3F
+        Emodul.num = 33
     End Sub
 
+    ''' <summary>
+    ''' The section part of the report: type, dimensions (mm) and modulus.
+    ''' </summary>
+    Public Sub Report()
+        Dim f() As String = {"A", "T45", "F8.0", "A"}
+        With synolorApp.Doc
+            .AddRows(1)
+            .AddText("Tvärsnitt.....................................................@")
+            .AddText("Typ " & [Enum].GetName(GetType(enumTvarSnittsTyper), Typ).Substring(1))
+            .AddWrite(f, "Höjd h", h.num * 1000, " mm")
+            .AddWrite(f, "Livbredd bw", If(Balk, bw.num, 1) * 1000, " mm")
+            If bfok.num > 0 And tfok.num > 0 Then
+                .AddWrite(f, "Flänsbredd överkant", bfok.num * 1000, " mm")
+                .AddWrite(f, "Flänstjocklek överkant", tfok.num * 1000, " mm")
+            End If
+            If bfuk.num > 0 And tfuk.num > 0 Then
+                .AddWrite(f, "Flänsbredd underkant", bfuk.num * 1000, " mm")
+                .AddWrite(f, "Flänstjocklek underkant", tfuk.num * 1000, " mm")
+            End If
+            .AddWrite(f, "Elasticitetsmodul", Emodul.num, " GPa")
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Stores the section in the input when its type or a dimension changed; True then.
+    ''' </summary>
     Public Function Modifierad_SetIndataParam() As Boolean
-        Throw New NotImplementedException()
+        Dim m As Boolean = h.Modifierad() Or bw.Modifierad() Or bfok.Modifierad() Or tfok.Modifierad() _
+            Or tsok.Modifierad() Or bfuk.Modifierad() Or tfuk.Modifierad() Or tsuk.Modifierad() _
+            Or Emodul.Modifierad() Or Typ <> m_TypSparad
+        If m Then SetIndataParam()
+        Return m
     End Function
 
     Public Sub SetIndataParam()
-        Throw New NotImplementedException()
+        With synolorApp.InputParam
+            .SetIndataParamInteger(enumInPar.eSektion_Typ, Typ, 0, 0)
+            .SetIndataParamSingle(enumInPar.eSektion_h, h.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eSektion_bw, bw.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eSektion_bfok, bfok.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eSektion_tfok, tfok.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eSektion_tsok, tsok.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eSektion_bfuk, bfuk.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eSektion_tfuk, tfuk.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eSektion_tsuk, tsuk.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eSektion_Emodul, Emodul.num, 0, 0)
+        End With
+        m_TypSparad = Typ
     End Sub
 
     Public Sub GetIndataParam()
-        Throw New NotImplementedException()
+        With synolorApp.InputParam
+            Typ = CType(.GetIndataParamInteger(enumInPar.eSektion_Typ, 0, 0), enumTvarSnittsTyper)
+            h.num = .GetIndataParamSingle(enumInPar.eSektion_h, 0, 0)
+            bw.num = .GetIndataParamSingle(enumInPar.eSektion_bw, 0, 0)
+            bfok.num = .GetIndataParamSingle(enumInPar.eSektion_bfok, 0, 0)
+            tfok.num = .GetIndataParamSingle(enumInPar.eSektion_tfok, 0, 0)
+            tsok.num = .GetIndataParamSingle(enumInPar.eSektion_tsok, 0, 0)
+            bfuk.num = .GetIndataParamSingle(enumInPar.eSektion_bfuk, 0, 0)
+            tfuk.num = .GetIndataParamSingle(enumInPar.eSektion_tfuk, 0, 0)
+            tsuk.num = .GetIndataParamSingle(enumInPar.eSektion_tsuk, 0, 0)
+            Emodul.num = .GetIndataParamSingle(enumInPar.eSektion_Emodul, 0, 0)
+        End With
+        m_TypSparad = Typ
     End Sub
 
 #Region "Graphics"

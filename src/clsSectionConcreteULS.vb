@@ -40,16 +40,16 @@ Public Class clsSectionConcreteULS
         ' Depths below from the compressed edge.
         Dim zN As Single = If(bottom, -Nexc, h + Nexc)
         Dim d2 As Single = If(bottom, tryckt.d, h - tryckt.d)
-        Dim lager As Integer = 1
-        For iter As Integer = 1 To 5
-            Dim dt As Single = If(bottom, dragen.d, h - dragen.d)
+        ' More bars lower d and ask for more area, so this settles within a few rounds.
+        For iter As Integer = 1 To 10
+            Dim dUsed As Single = dragen.d
+            Dim dt As Single = If(bottom, dUsed, h - dUsed)
             Dim T As Double
             If Not Dragkraft(N, Math.Abs(M), h, dt, zN, d2, bottom, T) Then Return enumRebarStatusCode.SectionError
             dragen.Area = CSng(T / dragen.fyd)
             dragen.GenerateBars(Section)
             If dragen.Rebars.Count > clsRebar.MaxLager Then Return enumRebarStatusCode.ToManyLayers
-            If Math.Max(dragen.Rebars.Count, 1) = lager Then Exit For
-            lager = Math.Max(dragen.Rebars.Count, 1)
+            If Math.Abs(dragen.d - dUsed) < 0.0001 Then Exit For
         Next
         Return enumRebarStatusCode.Ok
     End Function

@@ -7,10 +7,51 @@ Module basLAST13
     ''' <summary>
     ''' Generates the load curves of combination comb_base_1 for member NSTANG: 4 pattern-load
     ''' curves (minMf, maxMf, minMv, minMh) where variable loads and more than one span make
-    ''' patterns matter, else 1, and runs the frame analysis for them.
+    ''' patterns matter, else 1, and runs the frame analysis for them. The permanent load times its
+    ''' factor lies on every span, the variable load times its factor only on the spans that
+    ''' worsen the curve's effect.
     ''' </summary>
     Public Sub GenLaster(ByVal NSTANG As Integer, ByVal comb_base_1 As Integer, ByRef NoKurvor As Integer)
-        Throw New NotImplementedException()
+        Dim g As Single = 0
+        Dim p As Single = 0
+        With synolorApp.Construction
+            .Data2For()
+            For Each niva As clsLoadLevel In New clsLoadLevel() {.Load.Roof, .Load.Floor}
+                g += niva.Delning.num * niva.Egentyngd.num + niva.Beamweight.num
+                p += niva.Delning.num * niva.Variabel.num
+            Next
+        End With
+        Dim komb As clsLoadComb = clsLoadCombFile.List(comb_base_1 - 1)
+        Dim nSt As Integer = synolorApp.Construction.NodeList.NoOfElement
+        NoKurvor = If(p * komb.Variabel > 0 And nSt > 1, 4, 1)
+        clsFrame.InitResultat(NoKurvor)
+        Dim q(nSt) As Single
+        For K As Integer = 1 To NoKurvor
+            For j As Integer = 1 To nSt
+                q(j) = komb.Permanent * g
+                If Belastad(NoKurvor, K, NSTANG, j) Then q(j) += komb.Variabel * p
+            Next
+            clsFrame.Analys(K, q)
+        Next
     End Sub
+
+    ''' <summary>
+    ''' True when span j carries the variable load in curve K for member n: all spans with one
+    ''' curve; 1 minMf the spans an odd number away, 2 maxMf member n and every second span from
+    ''' it; 3 minMv and 4 minMh the two spans beside the support, then every second span outwards.
+    ''' </summary>
+    Private Function Belastad(ByVal NoKurvor As Integer, ByVal K As Integer, ByVal n As Integer, ByVal j As Integer) As Boolean
+        If NoKurvor = 1 Then Return True
+        Select Case K
+            Case 1
+                Return Math.Abs(j - n) Mod 2 = 1
+            Case 2
+                Return Math.Abs(j - n) Mod 2 = 0
+            Case 3
+                Return If(j >= n, (j - n) Mod 2 = 0, (n - 1 - j) Mod 2 = 0)
+            Case Else
+                Return If(j > n, (j - n - 1) Mod 2 = 0, (n - j) Mod 2 = 0)
+        End Select
+    End Function
 
 End Module

@@ -30,10 +30,28 @@ Public MustInherit Class clsBeam_bas
     End Property
 
     ''' <summary>
-    ''' The defaults of a new beam.
+    ''' The defaults of a new beam, ready to calculate: two spans of 6 m on three supports, flat,
+    ''' with snow on the roof and imposed load on the floor. Section, material and parameters get
+    ''' theirs from their own classes.
     ''' </summary>
     Protected Sub Initialize(ByVal Value As enumElement)
-        Throw New NotImplementedException()
+        clsNodeFile.List.Clear()
+        For Each x As Single In New Single() {0, 6, 12}
+            Dim nod As New clsNode With {.cTyp = enumNodeType.eStod}
+            nod.xkrd.num = x
+            clsNodeFile.List.Add(nod)
+        Next
+        Lutning.MinTal = -60
+        Lutning.MaxTal = 60
+        Lutning.num = 0
+        For Each niva As clsLoadLevel In New clsLoadLevel() {Load.Roof, Load.Floor}
+            For Each t As clsFlyttal In New clsFlyttal() {niva.Delning, niva.Egentyngd, niva.Beamweight, niva.Variabel}
+                t.MinTal = 0
+            Next
+        Next
+        Load.Roof.Variabel.num = 1.6
+        Load.Floor.Variabel.num = 2
+        clsLoadCombFile.SLS_base_1 = 3
     End Sub
 
     ''' <summary>
@@ -50,7 +68,8 @@ Public MustInherit Class clsBeam_bas
     ''' </summary>
     Public ReadOnly Property LengdLutande As Single
         Get
-        Throw New NotImplementedException()
+            Dim l As List(Of clsNode) = clsNodeFile.List
+            Return LutandeMatt(l(l.Count - 1).xkrd.num - l(0).xkrd.num)
         End Get
     End Property
 
@@ -58,28 +77,106 @@ Public MustInherit Class clsBeam_bas
     ''' A horizontal length turned into the length along the sloped axis.
     ''' </summary>
     Public Function LutandeMatt(ByVal x As Single) As Single
-        Throw New NotImplementedException()
+        Return CSng(x / Math.Cos(Lutning.num * Math.PI / 180))
     End Function
 
     ''' <summary>
-    ''' The drawing transform of the slope: a rotation by the slope angle.
+    ''' The drawing transform of the slope: a rotation by the slope angle about the beam's start
+    ''' (screen y points down, so a beam rising to the right turns by minus the angle).
     ''' </summary>
     Public ReadOnly Property oTrnKrd As Drawing2D.Matrix
         Get
-        Throw New NotImplementedException()
+            Dim m As New Drawing2D.Matrix
+            m.Rotate(-Lutning.num)
+            Return m
         End Get
     End Property
 
+    ''' <summary>
+    ''' True when anything the base holds, or the section, differs from the input store; the
+    ''' changes are stored and the frame gets the current section.
+    ''' </summary>
     Public Overridable Function Modifierad() As Boolean
-        Throw New NotImplementedException()
+        Dim p As clsInputParam = synolorApp.InputParam
+        Modifierad = Section_Modifierad_SetIndataParam() Or Lutning.Modifierad()
+        For Each niva As clsLoadLevel In New clsLoadLevel() {Load.Roof, Load.Floor}
+            Modifierad = Modifierad Or niva.Delning.Modifierad() Or niva.Egentyngd.Modifierad() _
+                Or niva.Beamweight.Modifierad() Or niva.Variabel.Modifierad()
+        Next
+        Modifierad = Modifierad Or clsNodeFile.List.Count <> p.GetIndataParamInteger(enumInPar.eNod_Antal, 0, 0)
+        For i As Integer = 1 To clsNodeFile.List.Count
+            Modifierad = Modifierad Or clsNodeFile.List(i - 1).xkrd.Modifierad() _
+                Or clsNodeFile.List(i - 1).cTyp <> p.GetIndataParamInteger(enumInPar.eNod_Typ, i, 0)
+        Next
+        Modifierad = Modifierad Or clsLoadCombFile.ULS_base_1 <> p.GetIndataParamInteger(enumInPar.eLastKomb_ULS, 0, 0) _
+            Or clsLoadCombFile.SLS_base_1 <> p.GetIndataParamInteger(enumInPar.eLastKomb_SLS, 0, 0)
+        Dim beam As clsBeam = TryCast(Me, clsBeam)
+        If beam IsNot Nothing Then Modifierad = Modifierad Or If(beam.LastOk.Value, 1, 0) <> p.GetIndataParamInteger(enumInPar.eLastOk, 0, 0)
+        If Modifierad Then MyClass.SetIndataParam()
+        Section_Data2For()
     End Function
 
+    ''' <summary>
+    ''' Stores nodes (eNod_Antal; eNod_x and eNod_Typ with the node number as row), slope, the
+    ''' loads of both levels, the chosen combinations and LastOk (1 = J) of the derived beam.
+    ''' </summary>
     Public Overridable Sub SetIndataParam()
-        Throw New NotImplementedException()
+        With synolorApp.InputParam
+            .SetIndataParamInteger(enumInPar.eNod_Antal, clsNodeFile.List.Count, 0, 0)
+            For i As Integer = 1 To clsNodeFile.List.Count
+                .SetIndataParamSingle(enumInPar.eNod_x, clsNodeFile.List(i - 1).xkrd.num, i, 0)
+                .SetIndataParamInteger(enumInPar.eNod_Typ, clsNodeFile.List(i - 1).cTyp, i, 0)
+            Next
+            .SetIndataParamSingle(enumInPar.eLutning, Lutning.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eLast_Tak_Delning, Load.Roof.Delning.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eLast_Tak_Egentyngd, Load.Roof.Egentyngd.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eLast_Tak_Balkvikt, Load.Roof.Beamweight.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eLast_Tak_Variabel, Load.Roof.Variabel.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eLast_Bjalklag_Delning, Load.Floor.Delning.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eLast_Bjalklag_Egentyngd, Load.Floor.Egentyngd.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eLast_Bjalklag_Balkvikt, Load.Floor.Beamweight.num, 0, 0)
+            .SetIndataParamSingle(enumInPar.eLast_Bjalklag_Variabel, Load.Floor.Variabel.num, 0, 0)
+            .SetIndataParamInteger(enumInPar.eLastKomb_ULS, clsLoadCombFile.ULS_base_1, 0, 0)
+            .SetIndataParamInteger(enumInPar.eLastKomb_SLS, clsLoadCombFile.SLS_base_1, 0, 0)
+            Dim beam As clsBeam = TryCast(Me, clsBeam)
+            If beam IsNot Nothing Then .SetIndataParamInteger(enumInPar.eLastOk, If(beam.LastOk.Value, 1, 0), 0, 0)
+        End With
     End Sub
 
+    ''' <summary>
+    ''' Reads what SetIndataParam stores.
+    ''' </summary>
     Public Overridable Sub GetIndataParam()
-        Throw New NotImplementedException()
+        With synolorApp.InputParam
+            clsNodeFile.List.Clear()
+            For i As Integer = 1 To .GetIndataParamInteger(enumInPar.eNod_Antal, 0, 0)
+                Dim nod As New clsNode
+                nod.cTyp = CType(.GetIndataParamInteger(enumInPar.eNod_Typ, i, 0), enumNodeType)
+                nod.xkrd.num = .GetIndataParamSingle(enumInPar.eNod_x, i, 0)
+                clsNodeFile.List.Add(nod)
+            Next
+            Lutning.num = .GetIndataParamSingle(enumInPar.eLutning, 0, 0)
+            Load.Roof.Delning.num = .GetIndataParamSingle(enumInPar.eLast_Tak_Delning, 0, 0)
+            Load.Roof.Egentyngd.num = .GetIndataParamSingle(enumInPar.eLast_Tak_Egentyngd, 0, 0)
+            Load.Roof.Beamweight.num = .GetIndataParamSingle(enumInPar.eLast_Tak_Balkvikt, 0, 0)
+            Load.Roof.Variabel.num = .GetIndataParamSingle(enumInPar.eLast_Tak_Variabel, 0, 0)
+            Load.Floor.Delning.num = .GetIndataParamSingle(enumInPar.eLast_Bjalklag_Delning, 0, 0)
+            Load.Floor.Egentyngd.num = .GetIndataParamSingle(enumInPar.eLast_Bjalklag_Egentyngd, 0, 0)
+            Load.Floor.Beamweight.num = .GetIndataParamSingle(enumInPar.eLast_Bjalklag_Balkvikt, 0, 0)
+            Load.Floor.Variabel.num = .GetIndataParamSingle(enumInPar.eLast_Bjalklag_Variabel, 0, 0)
+            clsLoadCombFile.ULS_base_1 = .GetIndataParamInteger(enumInPar.eLastKomb_ULS, 0, 0)
+            clsLoadCombFile.SLS_base_1 = .GetIndataParamInteger(enumInPar.eLastKomb_SLS, 0, 0)
+            Dim beam As clsBeam = TryCast(Me, clsBeam)
+            If beam IsNot Nothing Then beam.LastOk.Value = .GetIndataParamInteger(enumInPar.eLastOk, 0, 0) <> 0
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Puts the current section and material into clsMaterial for the frame analysis (GenLaster
+    ''' calls it before every analysis).
+    ''' </summary>
+    Friend Sub Data2For()
+        Section_Data2For()
     End Sub
 
     Protected MustOverride Sub Section_Data2For()

@@ -1,3 +1,6 @@
+Imports System.Globalization
+Imports System.IO
+
 ''' <summary>
 ''' The load combinations shipped with the program (LoadComb.txt beside it) and the chosen ULS and
 ''' SLS combinations, numbered from 1.
@@ -6,23 +9,39 @@ Public Class clsLoadCombFile
 
     Public Shared List As New List(Of clsLoadComb)
     Public Shared ULS_base_1 As Integer = 4
-    Public Shared SLS_base_1 As Integer = 1
+    Public Shared SLS_base_1 As Integer = 3
+
+    ''' <summary>
+    ''' Reads the file's rows "permanent factor;variable factor;description"; lines starting with #
+    ''' are comments.
+    ''' </summary>
+    Shared Sub New()
+        Dim szFil As String = Path.Combine(Path.GetDirectoryName(GetType(clsLoadCombFile).Assembly.Location), "LoadComb.txt")
+        For Each szRad As String In File.ReadAllLines(szFil, System.Text.Encoding.UTF8)
+            If szRad.Trim = "" OrElse szRad.StartsWith("#") Then Continue For
+            Dim szDel() As String = szRad.Split(";"c)
+            List.Add(New clsLoadComb With {
+                .Permanent = Single.Parse(szDel(0), CultureInfo.InvariantCulture),
+                .Variabel = Single.Parse(szDel(1), CultureInfo.InvariantCulture),
+                .desc = szDel(2).Trim})
+        Next
+    End Sub
 
     Public Shared ReadOnly Property Desc As List(Of String)
         Get
-        Throw New NotImplementedException()
+            Return List.Select(Function(c) c.desc).ToList
         End Get
     End Property
 
     Public Shared ReadOnly Property ULS_Text As String
         Get
-        Throw New NotImplementedException()
+            Return List(ULS_base_1 - 1).desc
         End Get
     End Property
 
     Public Shared ReadOnly Property SLS_Text As String
         Get
-        Throw New NotImplementedException()
+            Return List(SLS_base_1 - 1).desc
         End Get
     End Property
 

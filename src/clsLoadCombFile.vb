@@ -16,7 +16,9 @@ Public Class clsLoadCombFile
     ''' are comments.
     ''' </summary>
     Shared Sub New()
-        Dim szFil As String = Path.Combine(Path.GetDirectoryName(GetType(clsLoadCombFile).Assembly.Location), "LoadComb.txt")
+        ' CodeBase, not Location: a shadow-copied assembly leaves its data files behind.
+        Dim szMapp As String = Path.GetDirectoryName(New Uri(GetType(clsLoadCombFile).Assembly.CodeBase).LocalPath)
+        Dim szFil As String = Path.Combine(szMapp, "LoadComb.txt")
         For Each szRad As String In File.ReadAllLines(szFil, System.Text.Encoding.UTF8)
             If szRad.Trim = "" OrElse szRad.StartsWith("#") Then Continue For
             Dim szDel() As String = szRad.Split(";"c)

@@ -34,6 +34,7 @@ Public Class frmMain
     ''' True once a calculation of the current input has run, so the report and diagrams exist.
     ''' </summary>
     Private m_Beraknad As Boolean
+    Private m_Andrad As Boolean
     ''' <summary>
     ''' The view shown on screen, kept while the printer pages are drawn.
     ''' </summary>
@@ -106,8 +107,7 @@ Public Class frmMain
         MainMenuStrip = meny
 
         ' A new input starts unchanged: the defaults set by ElementTyp are not an edit.
-        synolorApp.Construction.Modifierad()
-        synolorApp.InputParam.Clear()
+        Oforandrad()
         VisaVal()
     End Sub
 
@@ -197,11 +197,22 @@ Public Class frmMain
 
     ''' <summary>
     ''' True when the input has changed since it was opened, saved or started. Construction's
-    ''' Modifierad pushes changed values into the input store, whose own mark stays until Save.
+    ''' Modifierad is read-and-clear (and pushes the changes into the input store), so the answer
+    ''' is kept until the input is saved or replaced.
     ''' </summary>
     Public Function Andrad() As Boolean
-        Return synolorApp.Construction.Modifierad() Or synolorApp.InputParam.Modifierad
+        If synolorApp.Construction.Modifierad() Then m_Andrad = True
+        Return m_Andrad
     End Function
+
+    ''' <summary>
+    ''' The input store holds every current value and nothing counts as changed.
+    ''' </summary>
+    Private Sub Oforandrad()
+        synolorApp.Construction.Modifierad()
+        synolorApp.Construction.SetIndataParam()
+        m_Andrad = False
+    End Sub
 
     ''' <summary>
     ''' Asks before unsaved changes are lost. False when the user cancels.
@@ -219,8 +230,7 @@ Public Class frmMain
         synolorApp.InputParam.Clear()
         synolorApp.Construction = New clsBeam
         synolorApp.Construction.ElementTyp = enumElement.eBetongElement
-        synolorApp.Construction.Modifierad()
-        synolorApp.InputParam.Clear()
+        Oforandrad()
         m_Fil = ""
         NyttResultat()
     End Sub
@@ -233,6 +243,7 @@ Public Class frmMain
         synolorApp.Construction.GetIndataParam()
         ' Reading sets the values' change marks; they are no edit.
         synolorApp.Construction.Modifierad()
+        m_Andrad = False
         synolorApp.RecentFiles.Add(szFil)
         m_Fil = szFil
         NyttResultat()
@@ -242,8 +253,7 @@ Public Class frmMain
     ''' Stores every input value and writes the input file.
     ''' </summary>
     Public Sub SparaFil(ByVal szFil As String)
-        synolorApp.Construction.Modifierad()
-        synolorApp.Construction.SetIndataParam()
+        Oforandrad()
         synolorApp.InputParam.Save(szFil)
         synolorApp.RecentFiles.Add(szFil)
         m_Fil = szFil
@@ -479,20 +489,23 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' GetAboutText's rows until it returns False, headings in capitals with a blank line before.
+    ''' GetAboutText's rows until it returns False; headings in capitals, a blank line before a
+    ''' heading that follows text.
     ''' </summary>
     Public Function OmText() As String
         Dim sb As New System.Text.StringBuilder
         Dim szRad As String = ""
         Dim bRubrik As Boolean
+        Dim bForeRubrik As Boolean = True
         Dim r As Integer = 0
         While synolorApp.GetAboutText(r, szRad, bRubrik)
             If bRubrik Then
-                If sb.Length > 0 Then sb.AppendLine()
+                If Not bForeRubrik Then sb.AppendLine()
                 sb.AppendLine(szRad.ToUpper)
             Else
                 sb.AppendLine(szRad)
             End If
+            bForeRubrik = bRubrik
             r += 1
         End While
         Return sb.ToString

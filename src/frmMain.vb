@@ -16,6 +16,7 @@ Public Class frmMain
     Private WithEvents picRitning As New PictureBox
     Private WithEvents m_Utskrift As New PrintDocument
     Private txtRapport As New TextBox
+    Private delning As New SplitContainer
     Private sepSenaste As New ToolStripSeparator
     Private m_Senaste As New List(Of ToolStripItem)
     Private m_RapportVal As New Dictionary(Of enumReportType, ToolStripMenuItem)
@@ -88,7 +89,7 @@ Public Class frmMain
         mnuHjalp.DropDownItems.Add(New ToolStripMenuItem("&Om…", Nothing, AddressOf mnuOm_Click))
         meny.Items.Add(mnuHjalp)
 
-        Dim delning As New SplitContainer With {.Dock = DockStyle.Fill, .SplitterDistance = 560}
+        delning.Dock = DockStyle.Fill
         picRitning.Dock = DockStyle.Fill
         picRitning.BackColor = Color.White
         delning.Panel1.Controls.Add(picRitning)
@@ -109,6 +110,10 @@ Public Class frmMain
         ' A new input starts unchanged: the defaults set by ElementTyp are not an edit.
         Oforandrad()
         VisaVal()
+    End Sub
+
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
+        delning.SplitterDistance = CInt(delning.Width * 0.55)
     End Sub
 
     Private Shared Function RapportNamn(ByVal typ As enumReportType) As String

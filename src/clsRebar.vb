@@ -68,6 +68,8 @@ Public Class clsRebar
         If Area <= 0 Or fi <= 0 Then Return
         Dim abar As Double = Math.PI * fi * fi / 4
         NoOfBars = CInt(Math.Ceiling(Area / abar - 0.000001))
+        ' An area below a millionth of a bar needs none (d stays as calcd gave it).
+        If NoOfBars = 0 Then Return
         Dim perLager As Integer
         If section.Balk Then
             section.GenSection()

@@ -30,10 +30,10 @@ Public Class clsSectionConcreteSLS
     Private m_zII As Double
     Private m_III As Double
 
-    ''' <summary>Ec,eff in MPa; Concrete.Ecm is in GPa.</summary>
+    ''' <summary>Ec,eff in MPa (Concrete.Ecm is in MPa).</summary>
     Private ReadOnly Property Eceff As Double
         Get
-            Return Concrete.Ecm * 1000.0 / (1.0 + fiEff)
+            Return Concrete.Ecm / (1.0 + fiEff)
         End Get
     End Property
 

@@ -105,36 +105,68 @@ Public Class clsSection
     End Sub
 
 #Region "Graphics"
+    ' Pixels per m of the drawn section, set by SetScale.
+    Private m_Skala As Single
+
+    ''' <summary>
+    ''' Fits the section into w × hh pixels.
+    ''' </summary>
     Public Sub SetScale(ByVal w As Integer, ByVal hh As Integer)
-        Throw New NotImplementedException()
+        GenSection()
+        Dim bmax As Single = Math.Max(Geometri.bw, Math.Max(Geometri.bfok, Geometri.bfuk))
+        m_Skala = If(bmax > 0 And Geometri.h > 0, Math.Min(w / bmax, hh / Geometri.h), 0)
     End Sub
 
+    ''' <summary>Half the drawn height, pixels.</summary>
     Public ReadOnly Property zmitt As Single
         Get
-        Throw New NotImplementedException()
+            Return Geometri.h * m_Skala / 2
         End Get
     End Property
 
+    ''' <summary>
+    ''' Adds the section's outline, its top edge centred at (x, z), to drawObjects.
+    ''' </summary>
     Public Sub Graphics(ByVal x As Integer, ByVal z As Integer, ByVal drawObjects As List(Of clsDrawObject))
-        Throw New NotImplementedException()
+        Dim g As typeSectionGeometry = Geometri
+        ' The depths where the width may turn or step; each is taken from above and from below.
+        Dim zz() As Single = {0, g.tfok, g.tfok + g.tsok, g.h - g.tfuk - g.tsuk, g.h - g.tfuk, g.h}
+        Dim sida As New List(Of PointF)
+        For Each zi As Single In zz.Where(Function(v) v >= 0 And v <= g.h).Distinct().OrderBy(Function(v) v)
+            For Each d As Single In {-0.000001F, 0.000001F}
+                Dim b As Single = Bredd(Typ, g, Math.Min(Math.Max(zi + d, 0), g.h))
+                sida.Add(New PointF(b / 2 * m_Skala, zi * m_Skala))
+            Next
+        Next
+        Dim punkter As New List(Of PointF)(sida)
+        For i As Integer = sida.Count - 1 To 0 Step -1
+            punkter.Add(New PointF(-sida(i).X, sida(i).Y))
+        Next
+        Dim o As New clsDrawObject With {.xstartpaper = x, .zstartpaper = z, .FillColour = enumFarg.eLightGray, .LinjeTjocklek = enumLinjeTjocklek.etjock}
+        o.Polylinje(punkter.ToArray, True)
+        drawObjects.Add(o)
     End Sub
 
     ''' <summary>Half the height, m.</summary>
     Public ReadOnly Property Height2 As Single
         Get
-        Throw New NotImplementedException()
+            Return h.num / 2
         End Get
     End Property
 
+    ''' <summary>The top flange's thickness drawn, m (0 without a flange).</summary>
     Public ReadOnly Property tftop As Single
         Get
-        Throw New NotImplementedException()
+            GenSection()
+            Return Geometri.tfok
         End Get
     End Property
 
+    ''' <summary>The bottom flange's thickness drawn, m (0 without a flange).</summary>
     Public ReadOnly Property tfbottom As Single
         Get
-        Throw New NotImplementedException()
+            GenSection()
+            Return Geometri.tfuk
         End Get
     End Property
 #End Region

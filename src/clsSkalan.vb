@@ -6,8 +6,15 @@ Public Class clsSkalan
     Public DiagramTyp As enumDiagramTyp
     Public Skala As Single
 
+    ''' <summary>
+    ''' Skala = pixels / max |value|; 0 when every value is 0, so the diagram lies on its axis.
+    ''' </summary>
     Public Sub Define(ByVal pixels As Single, ByVal values As List(Of Single))
-        Throw New NotImplementedException()
+        Dim vmax As Single = 0
+        For Each v As Single In values
+            vmax = Math.Max(vmax, Math.Abs(v))
+        Next
+        Skala = If(vmax > 0, pixels / vmax, 0)
     End Sub
 
 End Class

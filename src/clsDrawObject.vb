@@ -33,7 +33,7 @@ Public Class clsDrawObject
     ' Distance of a dimension line from the object's origin, and a support symbol's size, pixels
     ' at PixelPerPappersmm = 1.
     Private Const MATTAVSTAND As Single = 40
-    Private Const UPPLAGSTORLEK As Single = 10
+    Private Const UPPLAGSTORLEK As Single = 12
 
     ''' <summary>
     ''' Adds a line through the points; a closed one is a filled polygon.

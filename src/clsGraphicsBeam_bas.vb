@@ -144,16 +144,18 @@ Public MustInherit Class clsGraphicsBeam_bas
             i += 1S
         Next
 
-        ' One line per member and curve, closed to the axis at the member's ends.
+        ' One line per member and curve; a force line is closed to the axis at the member's ends.
         Dim xMin, xMax, vMin, vMax As Single
+        Dim bSlut As Boolean = typ <> enumDiagramTyp.enedbojning
         For j As Integer = 0 To kurvor.Count - 1
-            Dim p As New List(Of PointF) From {New PointF(xs(j)(0) * scale, 0)}
+            Dim p As New List(Of PointF)
+            If bSlut Then p.Add(New PointF(xs(j)(0) * scale, 0))
             For k As Integer = 0 To xs(j).Length - 1
                 p.Add(New PointF(xs(j)(k) * scale, tecken * kurvor(j)(k) * skalan.Skala))
                 If kurvor(j)(k) > vMax Then vMax = kurvor(j)(k) : xMax = xs(j)(k)
                 If kurvor(j)(k) < vMin Then vMin = kurvor(j)(k) : xMin = xs(j)(k)
             Next
-            p.Add(New PointF(xs(j)(xs(j).Length - 1) * scale, 0))
+            If bSlut Then p.Add(New PointF(xs(j)(xs(j).Length - 1) * scale, 0))
             o = NyttObjekt(x0, 0, z0, 0)
             o.LineColour = farg
             o.Polylinje(p.ToArray, False)

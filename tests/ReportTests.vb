@@ -1,0 +1,84 @@
+Public Class ReportTests
+
+    Private Shared Function Rader(d As clsDoc) As String()
+        Return d.Text.Split(New String() {vbCrLf}, StringSplitOptions.None)
+    End Function
+
+    <Fact>
+    Public Sub AddWrite_CodesAndFormats()
+        Dim d As New clsDoc
+        ' T55 writes over the placeholder; the fourth code finds no value and ends the line
+        d.AddWrite(New String() {"A", "T55", "F6.2", "A"}, "kt................................................... --.--   ", 0.4F)
+        d.AddWrite(New String() {"A", "F8.1", "I4", "3X", "A"}, New Object() {"uk v", -12.349, 3.6, "x"})
+        d.AddWrite(New String() {"F5.2", "F8.0", "I2"}, 12.346, -0.2, 12345)
+        d.AddWrite(New String() {"A", "T3", "A", "A"}, "abcdef", "XY", "z", "extra")
+        Dim r() As String = Rader(d)
+        Assert.Equal("kt................................................... " & "  0.40", r(0))
+        Assert.Equal(60, r(0).Length)
+        Assert.Equal("uk v   -12.3   4   x", r(1))
+        ' wider than the field: written in full; rounding never gives "-0"
+        Assert.Equal("12.35       012345", r(2))
+        Assert.Equal("abXYzf", r(3))
+        Assert.Equal("  3.14", d.Format_Flyttal(3.14159F, 6, 2))
+        Assert.Equal("  3", d.Format_Flyttal(2.5F, 3, 0))
+        Assert.Equal(" 0.0", d.Format_Flyttal(-0.01F, 4, 1))
+        Assert.Equal("  42", d.Format_Heltal(42, 4))
+        Assert.Equal("12345", d.Format_Heltal(12345, 4))
+    End Sub
+
+    <Fact>
+    Public Sub Headings_PagesAndPrintHeading()
+        Dim d As New clsDoc
+        ' an empty page is not begun
+        d.MakeNewPage()
+        d.AddRub("Balk betong.....@")
+        d.AddText("Nedböjning....@")
+        Assert.True(d.PrintHeading(1))
+        Assert.False(d.PrintHeading(1))
+        d.MakeNewPage()
+        Assert.True(d.PrintHeading(1))
+        d.BeginTable(5)
+        Assert.True(d.PrintHeading(1))
+        d.EndTable()
+        Assert.False(d.PrintHeading(1))
+        ' rows that do not fit on the page start a new one, and the heading is written again
+        d.AddRows(clsDoc.RaderPerSida - 2)
+        Assert.True(d.PrintHeading(1))
+        Dim r() As String = Rader(d)
+        Assert.Equal("Balk betong.....", r(0))
+        Assert.Equal("Nedböjning....", r(1))
+        Assert.Equal(clsDoc.Sidbrytning, r(2))
+        Assert.Equal(2, r.Count(Function(s) s = clsDoc.Sidbrytning))
+        Assert.DoesNotContain("@", d.Text)
+        d.Clear()
+        Assert.Equal("", d.Text)
+    End Sub
+
+    <Fact>
+    Public Sub UTARM_StepsPerSide()
+        Dim app As New clscaeApp
+        basSynolorApp.synolorApp = app
+        With app.Construction.Arm
+            .Init()
+            .Stang = 2
+            ' top left: 2 steps, top right: 1 step, bottom: 1 step stored on both sides
+            .Curtailment.save(enumEdge.top, enumSide.Left, 1, 2, 0, 0, 1.2, 0, False, 2)
+            .Curtailment.save(enumEdge.top, enumSide.Left, 2, 2, 0, 0, 0.6, 0, False, 3)
+            .Curtailment.save(enumEdge.top, enumSide.Right, 1, 1, 0, 0, 4.5, 0, False, 4)
+            .Curtailment.save(enumEdge.bottom, enumSide.Left, 1, 1, 0, 0, 0.3, 0, False, 5)
+            .Curtailment.save(enumEdge.bottom, enumSide.Right, 1, 1, 0, 0, 5.7, 0, False, 5)
+        End With
+        basUTARM.UTARM(True, 6.0!)
+        Dim r() As String = Rader(app.Doc)
+        Assert.Equal("Avkortning av armering........................................", r(2))
+        Assert.Equal("ök    vänster    1      2    0.00    1.20", r(6))
+        Assert.Equal("ök    vänster    2      3    0.00    0.60", r(7))
+        Assert.Equal("ök    höger      1      4    4.50    6.00", r(8))
+        Assert.Equal("uk               1      5    0.30    5.70", r(9))
+        Assert.Equal(10, r.Length)
+        app.Doc.Clear()
+        basUTARM.UTARM(False, 6.0!)
+        Assert.Contains("Delning", app.Doc.Text)
+    End Sub
+
+End Class

@@ -186,8 +186,86 @@ Public MustInherit Class clsBeam_bas
     ''' The statics part of the report: nodes, members, loads, combination, support moments, span
     ''' moments and reactions per curve.
     ''' </summary>
+    ''' <remarks>
+    ''' bKort leaves out the input (nodes, members and loads). The forces come from a new analysis
+    ''' of the ULS combination per member with its pattern-load curves as GenLaster makes them; the
+    ''' reactions are those of the member's end nodes under each curve.
+    ''' </remarks>
     Public Sub StatikUtskrift(ByVal bKort As Boolean)
-        Throw New NotImplementedException()
+        Dim nSt As Integer = NodeList.NoOfElement
+        Dim I1, I2, icrd As Integer
+        Dim fDx, fDz, a As Single
+        With synolorApp.Doc
+            .AddRub("Statik........................................................@")
+            If Not bKort Then
+                .BeginTable(clsNodeFile.List.Count + 6)
+                .AddRows(2)
+                .AddText("Noder.........................................................@")
+                .AddRows(1)
+                .AddText("Nod       x   Upplag")
+                .AddText("          m")
+                For i As Integer = 1 To clsNodeFile.List.Count
+                    .AddWrite(New String() {"I3", "F9.2", "3X", "A"}, i, clsNodeFile.List(i - 1).xkrd.num, clsNodeFile.List(i - 1).cTyp.ToString().Substring(1))
+                Next
+                .EndTable()
+                .BeginTable(nSt + 6)
+                .AddRows(2)
+                .AddText("Stänger.......................................................@")
+                .AddRows(1)
+                .AddText("Stång  Nod  Nod   Längd")
+                .AddText("                    m")
+                For j As Integer = 1 To nSt
+                    clsFrame.STDAT(j, I1, I2, icrd, fDx, fDz, a, a, a, a, "LOAD")
+                    .AddWrite(New String() {"I5", "I5", "I5", "F8.2"}, j, I1, I2, Math.Sqrt(fDx * fDx + fDz * fDz))
+                Next
+                .EndTable()
+                .BeginTable(8)
+                .AddRows(2)
+                .AddText("Laster........................................................@")
+                .AddRows(1)
+                .AddText("Nivå       Delning  Egentyngd  Balkvikt  Variabel")
+                .AddText("              m       kN/m2      kN/m     kN/m2")
+                Dim fmt() As String = {"A", "T11", "F8.2", "F11.2", "F10.2", "F10.2"}
+                For Each niva As Tuple(Of String, clsLoadLevel) In {Tuple.Create("Tak", Load.Roof), Tuple.Create("Bjälklag", Load.Floor)}
+                    With niva.Item2
+                        synolorApp.Doc.AddWrite(fmt, niva.Item1, .Delning.num, .Egentyngd.num, .Beamweight.num, .Variabel.num)
+                    End With
+                Next
+                .EndTable()
+                .AddRows(1)
+                .AddWrite(New String() {"A", "A"}, "Lastkombination: ", clsLoadCombFile.ULS_Text)
+            End If
+
+            Dim KurvTxt() As String = {"MinMf", "MaxMf", "MinMv", "MinMh"}
+            For j As Integer = 1 To nSt
+                Dim NoKurvor, NSEGM As Integer
+                basLAST13.GenLaster(j, clsLoadCombFile.ULS_base_1, NoKurvor)
+                clsFrame.STDAT(j, I1, I2, icrd, fDx, fDz, a, a, a, a, "LOAD")
+                Dim L As Single = CSng(Math.Sqrt(fDx * fDx + fDz * fDz))
+                With clsFrame.SectionForces
+                    .ForceKrd.Init(L)
+                    .LSTSNT(j, fDx, fDz, NoKurvor)
+                    NSEGM = .ForceKrd.AntalSegment
+                    .SEGVV(j, NoKurvor, NSEGM, L)
+                    .SEGNMV(j, NoKurvor, NSEGM, "NOLL")
+                    NSEGM = .ForceKrd.AntalSegment
+                End With
+                .BeginTable(NoKurvor + 6)
+                .AddRows(2)
+                .AddText("Stång " & j.ToString & ", " & clsLoadCombFile.ULS_Text & "@")
+                .AddRows(1)
+                .AddText("Kurva      Mv       Mf      x       Mh       Rv       Rh")
+                .AddText("          kNm      kNm      m      kNm       kN       kN")
+                For K As Integer = 1 To NoKurvor
+                    Dim Mv, Mh, xMmax, Mmax, xMmin, Mmin As Single
+                    clsFrame.SectionForces.EXTREM(K, NSEGM, Mv, Mh, xMmax, Mmax, xMmin, Mmin)
+                    .AddWrite(New String() {"A", "T6", "F8.1", "F9.1", "F7.2", "F9.1", "F9.1", "F9.1"},
+                              If(NoKurvor = 1, "Alla", KurvTxt(K - 1)), Mv, Mmax, xMmax, Mh,
+                              clsFrame.Reaktion(K, I1), clsFrame.Reaktion(K, I2))
+                Next
+                .EndTable()
+            Next
+        End With
     End Sub
 
 End Class

@@ -81,4 +81,44 @@ Public Class ReportTests
         Assert.Contains("Delning", app.Doc.Text)
     End Sub
 
+    ''' <summary>
+    ''' The example beam (examples/tvafack.txt): two 6 m spans on three supports, roof load with
+    ''' spacing 5 m, 0.4 kN/m2 and 4 kN/m permanent, 1.6 kN/m2 variable; ULS 6.10b.
+    ''' </summary>
+    Private Shared Function Exempel() As clscaeApp
+        Dim app As clscaeApp = basTestApp.NyApp()
+        With app.Construction
+            .Section.h.num = 0.5 : .Section.bw.num = 0.3 : .Section.Emodul.num = 33
+            .Section.Typ = enumTvarSnittsTyper.eRegtangulart
+            With .Load.Roof
+                .Delning.num = 5 : .Egentyngd.num = 0.4 : .Beamweight.num = 4 : .Variabel.num = 1.6
+            End With
+            With .Load.Floor
+                .Delning.num = 0 : .Egentyngd.num = 0 : .Beamweight.num = 0 : .Variabel.num = 0
+            End With
+        End With
+        clsLoadCombFile.ULS_base_1 = 4
+        clsLoadCombFile.SLS_base_1 = 3
+        app.Doc.Clear()
+        Return app
+    End Function
+
+    <Fact>
+    Public Sub StatikRapport_SupportMomentOfTheMiddleSupport()
+        Dim app As clscaeApp = Exempel()
+        app.Construction.Calculate.m_ReportType = enumReportType.eStatikRapport
+        app.Construction.Calculate.Report()
+        Dim r() As String = Rader(app.Doc)
+        Assert.Contains("Lastkombination: ULS 6.10b 1,2·G + 1,5·Q", r)
+        Assert.Contains("  2     6.00   Stod", r)
+        Assert.Contains("Tak           5.00       0.40      4.00      1.60", r)
+        ' q = 1.2·6 + 1.5·8 = 19.2 on both spans: Mstöd = -qL²/8, Mf = 9qL²/128 at 3L/8,
+        ' reactions 3qL/8 and 10qL/8
+        Dim i As Integer = Array.IndexOf(r, "Stång 1, ULS 6.10b 1,2·G + 1,5·Q")
+        Assert.True(i > 0)
+        Dim minMh As String = r.Skip(i).First(Function(s) s.StartsWith("MinMh"))
+        Assert.Equal("MinMh     0.0     48.6   2.25    -86.4     43.2    144.0", minMh)
+        Assert.DoesNotContain(clsDoc.Sidbrytning, r)
+    End Sub
+
 End Class

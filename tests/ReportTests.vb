@@ -121,4 +121,39 @@ Public Class ReportTests
         Assert.DoesNotContain(clsDoc.Sidbrytning, r)
     End Sub
 
+    <Fact>
+    Public Sub ThreeReports_AfterAnalys()
+        Dim app As clscaeApp = Exempel()
+        app.Construction.Calculate.Analys()
+        Dim txt As New Dictionary(Of enumReportType, String)
+        For Each t As enumReportType In [Enum].GetValues(GetType(enumReportType))
+            app.Doc.Clear()
+            app.Construction.Calculate.m_ReportType = t
+            app.Construction.Calculate.Report()
+            txt(t) = app.Doc.Text
+        Next
+        Assert.DoesNotContain("Armering av stång", txt(enumReportType.eStatikRapport))
+        Assert.DoesNotContain("Statik", txt(enumReportType.eBetongRapport))
+        Assert.StartsWith(txt(enumReportType.eStatikRapport) & vbCrLf & clsDoc.Sidbrytning, txt(enumReportType.eRapport))
+        Assert.EndsWith(txt(enumReportType.eBetongRapport), txt(enumReportType.eRapport))
+        Dim r() As String = txt(enumReportType.eBetongRapport).Split(New String() {vbCrLf}, StringSplitOptions.None)
+        Assert.DoesNotContain(r, Function(s) s.Contains("@"))
+        Dim i As Integer = Array.IndexOf(r, "Armering av stång 1 med längden 6.00 m, ULS 6.10b 1,2·G + 1,5·Q")
+        Assert.True(i > 0)
+        ' top area at the middle support: -86.4 kNm needs about M / (0.9·d·fyd) = 530 mm2
+        Dim okh() As String = r.Skip(i).First(Function(s) s.StartsWith("ök h")).Split(" "c).Where(Function(s) s <> "").ToArray()
+        Assert.Equal(-86.4, CDbl(okh(2)), 1)
+        Assert.InRange(CDbl(okh(6)), 450, 650)
+        Assert.Contains(r, Function(s) s.StartsWith("ök    höger      1"))
+        ' stirrups: a spacing and a count on every row of the table
+        Dim j As Integer = Array.FindIndex(r, i, Function(s) s.StartsWith("Skjuvarmering"))
+        Dim byglar() As String = r(j + 4).Split(" "c).Where(Function(s) s <> "").ToArray()
+        Assert.Equal(11, byglar.Length)
+        Assert.True(CDbl(byglar(9)) > 0)
+        ' deflection of the first span (mm), between 0 and L/250
+        Dim k As Integer = Array.FindIndex(r, i, Function(s) s.StartsWith("Nedböjning...."))
+        Dim ned() As String = r(k + 4).Split(" "c).Where(Function(s) s <> "").ToArray()
+        Assert.InRange(Math.Abs(CDbl(ned(1))), 0.5, 24)
+    End Sub
+
 End Class

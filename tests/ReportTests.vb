@@ -140,20 +140,22 @@ Public Class ReportTests
         Assert.DoesNotContain(r, Function(s) s.Contains("@"))
         Dim i As Integer = Array.IndexOf(r, "Armering av stång 1 med längden 6.00 m, ULS 6.10b 1,2·G + 1,5·Q")
         Assert.True(i > 0)
-        ' top area at the middle support: -86.4 kNm needs about M / (0.9·d·fyd) = 530 mm2
+        ' top area at the middle support: -86.4 kNm needs about M / (0.9·d·fyd) = 490 mm2
         Dim okh() As String = r.Skip(i).First(Function(s) s.StartsWith("ök h")).Split(" "c).Where(Function(s) s <> "").ToArray()
-        Assert.Equal(-86.4, CDbl(okh(2)), 1)
-        Assert.InRange(CDbl(okh(6)), 450, 650)
+        Assert.Equal(-86.4, Val(okh(2)), 1)
+        Assert.InRange(Val(okh(6)), 450, 650)
         Assert.Contains(r, Function(s) s.StartsWith("ök    höger      1"))
         ' stirrups: a spacing and a count on every row of the table
         Dim j As Integer = Array.FindIndex(r, i, Function(s) s.StartsWith("Skjuvarmering"))
         Dim byglar() As String = r(j + 4).Split(" "c).Where(Function(s) s <> "").ToArray()
         Assert.Equal(11, byglar.Length)
-        Assert.True(CDbl(byglar(9)) > 0)
-        ' deflection of the first span (mm), between 0 and L/250
+        Assert.True(Val(byglar(9)) > 0)
+        ' deflection of the first span (mm): larger with the span loaded (MaxMf), below L/250
         Dim k As Integer = Array.FindIndex(r, i, Function(s) s.StartsWith("Nedböjning...."))
-        Dim ned() As String = r(k + 4).Split(" "c).Where(Function(s) s <> "").ToArray()
-        Assert.InRange(Math.Abs(CDbl(ned(1))), 0.5, 24)
+        Dim minMf As Double = Val(r(k + 4).Split(" "c).Where(Function(s) s <> "")(1))
+        Dim maxMf As Double = Val(r(k + 5).Split(" "c).Where(Function(s) s <> "")(1))
+        Assert.InRange(minMf, 0.1, maxMf - 0.5)
+        Assert.True(maxMf < 24)
     End Sub
 
 End Class

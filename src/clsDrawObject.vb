@@ -225,7 +225,10 @@ Public Class clsDrawObject
             Using f As New Font(FontFamily.GenericSansSerif, TextSize * PixelPerPappersmm), sf As New StringFormat, b As New SolidBrush(Farg(LineColour))
                 sf.Alignment = lage(AlignHorizontalText)
                 sf.LineAlignment = lage(AlignVerticalText)
-                g.DrawString(Text, f, b, p, sf)
+                ' The anchor goes into the transform: printing under Mono scales the point
+                ' argument of DrawString apart from the transform.
+                g.TranslateTransform(p.X, p.Y)
+                g.DrawString(Text, f, b, 0, 0, sf)
             End Using
         End If
         g.Restore(st)

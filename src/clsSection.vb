@@ -95,6 +95,7 @@ Public Class clsSection
     ''' A rectangle 0.5 × 0.3 m without flanges, E 33 GPa.
     ''' </summary>
     Public Sub New()
+        Typ = enumTvarSnittsTyper.eRegtangulart
         h.num = 0.5F
         bw.num = 0.3F
         Emodul.num = 33

@@ -9,8 +9,6 @@ Public Class GraphicsTests
     ''' <summary>The example beam of a new application, calculated.</summary>
     Private Shared Function Beraknad() As clsGraphicsBeam
         basTestApp.NyApp()
-        ' The section type is Shared and outlives an application; the example beam's is rectangular.
-        synolorApp.Construction.Section.Typ = enumTvarSnittsTyper.eRegtangulart
         synolorApp.Construction.Calculate.Analys()
         Return New clsGraphicsBeam
     End Function

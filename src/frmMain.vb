@@ -187,11 +187,9 @@ Public Class frmMain
     ''' Writes the report of the chosen type into the report box.
     ''' </summary>
     Private Sub VisaRapport()
-        ' Late bound: Clear and Text belong to the report document.
-        Dim doc As Object = synolorApp.Doc
-        doc.Clear()
+        synolorApp.Doc.Clear()
         synolorApp.Construction.Calculate.Report()
-        txtRapport.Text = doc.Text
+        txtRapport.Text = synolorApp.Doc.Text
     End Sub
 
     Public ReadOnly Property RapportText As String
@@ -481,9 +479,12 @@ Public Class frmMain
 
     Private Sub m_Utskrift_PrintPage(sender As Object, e As PrintPageEventArgs) Handles m_Utskrift.PrintPage
         Dim ram As Rectangle = e.MarginBounds
+        ' Mono hands every page the same Graphics, so the margin shift is undone after the page.
+        Dim st As Drawing2D.GraphicsState = e.Graphics.Save()
         e.Graphics.TranslateTransform(ram.Left, ram.Top)
         Grafik.Create(ram.Width, ram.Height, m_Objekt)
         Rita(e.Graphics)
+        e.Graphics.Restore(st)
         Grafik.pageNumber += 1
         e.HasMorePages = Grafik.pageNumber <= 3
     End Sub

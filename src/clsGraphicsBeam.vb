@@ -321,9 +321,9 @@ Public Class clsGraphicsBeam
 
         Dim eArmGraphics = synolorApp.Construction.Arm.Curtailment.GetGraphics(synolorApp.Construction.NodeList.Count - 1, synolorApp.Construction.NodeList.GetNodeXCoords)
 
-        ' The range is symmetric, ±Asmax. Defined over half the window height, the largest area
-        ' reaches the window edge from the mid-height axis.
-        eArmNed.Add(CSng(synolorApp.Construction.Arm.AsSection.Asmaxmm2))
+        ' The range is symmetric, ±Asmax, the larger of the designed areas and the bars drawn.
+        ' Defined over half the window height, the largest area keeps inside the window edge.
+        eArmNed.Add(CSng(Math.Max(synolorApp.Construction.Arm.AsSection.Asmaxmm2, eArmGraphics.Select(Function(a) a.SumArea * 1000000.0).DefaultIfEmpty(0).Max())))
         eArmNed.Add(-eArmNed(0))
 
         skalan.DiagramTyp = enumDiagramTyp.eas

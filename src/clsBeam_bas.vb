@@ -59,7 +59,7 @@ Public MustInherit Class clsBeam_bas
     ''' </summary>
     Public ReadOnly Property Limtra As Boolean
         Get
-            Return False
+            Return m_SectionType = enumSectionType.eTra
         End Get
     End Property
 

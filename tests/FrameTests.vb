@@ -153,36 +153,21 @@ Public Class FrameTests
         Assert.Equal(45, M, 2) : Assert.Equal(0, N, 2)
     End Sub
 
-    ''' <summary>The base's own input, apart from the section and the other parts.</summary>
-    Private Class BasBalk
-        Inherits clsBeam_bas
-        Public Sub New()
-            MyBase.New(enumSectionType.ematt)
-        End Sub
-        Protected Overrides Sub Section_Data2For()
-        End Sub
-        Protected Overrides Function Section_Modifierad_SetIndataParam() As Boolean
-            Return False
-        End Function
-    End Class
-
     <Fact>
     Public Sub Input_NodesSlopeLoadsAndCombinationsRoundTrip()
         Balk({0, 4, 10}, {enumNodeType.eFastinspänd, enumNodeType.eStod, enumNodeType.eFriande}, 2.5F, 1.5F, 10)
         clsLoadCombFile.ULS_base_1 = 5
-        Dim b As New BasBalk
-        b.Lutning.num = 10
-        b.Load.Roof.Variabel.num = 1.5F
+        Dim b As clsBeam = synolorApp.Construction
         Assert.True(b.Modifierad())
         Assert.False(b.Modifierad())
+        ' A node type is no value object: the change is seen against the store.
         clsNodeFile.List(2).cTyp = enumNodeType.eStod
         Assert.True(b.Modifierad())
         Dim szFil As String = Path.GetTempFileName()
         synolorApp.InputParam.Save(szFil)
-        basTestApp.NyApp()
+        b = basTestApp.NyApp().Construction
         synolorApp.InputParam.Load(szFil)
         File.Delete(szFil)
-        b = New BasBalk
         b.GetIndataParam()
         Assert.Equal(3, clsNodeFile.List.Count)
         Assert.Equal(10, clsNodeFile.List(2).xkrd.num)

@@ -12,12 +12,7 @@ Public Class ULSTests
     ''' clsCalc.Calc does before it reaches the frame analysis.
     ''' </summary>
     Private Function Uppsatt(typ As enumTvarSnittsTyper, h As Single, bw As Single, Optional bfok As Single = 0, Optional tfok As Single = 0, Optional fi As Single = 0.016F) As clsCalc
-        Try
-            NyApp()
-        Catch ex As NotImplementedException
-            ' The beam's defaults belong to the frame part; the material is what this part needs.
-            synolorApp.Construction.BetongMaterial = New clsConcreteMaterial
-        End Try
+        NyApp()
         Dim c As clsCalc = synolorApp.Construction.Calculate
         With synolorApp.Construction.Section
             .Typ = typ : .h.num = h : .bw.num = bw : .bfok.num = bfok : .tfok.num = tfok
@@ -166,12 +161,12 @@ Public Class ULSTests
             Assert.True(.Section.Modifierad_SetIndataParam())
             Assert.False(.Section.Modifierad_SetIndataParam())
             Assert.True(.BetongMaterial.Modifierad() Or .Parametrar.Modifierad())
-            .SetIndataParam_ec211()
+            ' The edges' exposure classes are stored by their Get pair and read by their Set pair.
+            .SetIndataParam()
             .Section.h.num = 1 : .Section.Typ = enumTvarSnittsTyper.eRegtangulart
             .BetongMaterial.Betong.Lista.Index = 0 : .BetongMaterial.CmUk.num = 0.05F
             .Parametrar.AlphaBygel.num = 90 : .UkMiljo.Klass.Index = 0
-            .Section.GetIndataParam() : .BetongMaterial.GetIndataParam()
-            .Parametrar.GetIndataParam() : .UkMiljo.SetIndataParam()
+            .GetIndataParam()
             Assert.Equal(enumTvarSnittsTyper.eT_tvarsnitt, .Section.Typ)
             Assert.Equal(0.6F, .Section.h.num)
             Assert.Equal(25.0F, .BetongMaterial.Betong.fck)

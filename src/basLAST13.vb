@@ -54,4 +54,26 @@ Module basLAST13
         End Select
     End Function
 
+    ''' <summary>
+    ''' GenLaster for member NSTANG, then its section forces built as ULSDim builds them. Returns
+    ''' the segment count, with the curve count in NoKurvor and the member's end nodes and length.
+    ''' </summary>
+    Friend Function Snittkrafter(ByVal NSTANG As Integer, ByVal comb_base_1 As Integer, ByRef NoKurvor As Integer, ByRef I1 As Integer, ByRef I2 As Integer, ByRef L As Single) As Integer
+        Dim icrd As Integer, fDx, fDz, a As Single
+        Dim NSEGM As Integer
+        GenLaster(NSTANG, comb_base_1, NoKurvor)
+        clsFrame.STDAT(NSTANG, I1, I2, icrd, fDx, fDz, a, a, a, a, "LOAD")
+        L = CSng(Math.Sqrt(fDx * fDx + fDz * fDz))
+        With clsFrame.SectionForces
+            .ForceKrd.Init(L)
+            .LSTSNT(NSTANG, fDx, fDz, NoKurvor)
+            NSEGM = .ForceKrd.AntalSegment
+            .SEGVV(NSTANG, NoKurvor, NSEGM, L)
+            .SEGNMV(NSTANG, NoKurvor, NSEGM, "NOLL")
+            NSEGM = .ForceKrd.AntalSegment
+            .SEGNMV(NSTANG, NoKurvor, NSEGM, "SAVE")
+        End With
+        Return NSEGM
+    End Function
+
 End Module

@@ -238,18 +238,8 @@ Public MustInherit Class clsBeam_bas
 
             Dim KurvTxt() As String = {"MinMf", "MaxMf", "MinMv", "MinMh"}
             For j As Integer = 1 To nSt
-                Dim NoKurvor, NSEGM As Integer
-                basLAST13.GenLaster(j, clsLoadCombFile.ULS_base_1, NoKurvor)
-                clsFrame.STDAT(j, I1, I2, icrd, fDx, fDz, a, a, a, a, "LOAD")
-                Dim L As Single = CSng(Math.Sqrt(fDx * fDx + fDz * fDz))
-                With clsFrame.SectionForces
-                    .ForceKrd.Init(L)
-                    .LSTSNT(j, fDx, fDz, NoKurvor)
-                    NSEGM = .ForceKrd.AntalSegment
-                    .SEGVV(j, NoKurvor, NSEGM, L)
-                    .SEGNMV(j, NoKurvor, NSEGM, "NOLL")
-                    NSEGM = .ForceKrd.AntalSegment
-                End With
+                Dim NoKurvor As Integer, L As Single
+                Dim NSEGM As Integer = basLAST13.Snittkrafter(j, clsLoadCombFile.ULS_base_1, NoKurvor, I1, I2, L)
                 .BeginTable(NoKurvor + 6)
                 .AddRows(2)
                 .AddText("Stång " & j.ToString & ", " & clsLoadCombFile.ULS_Text & "@")

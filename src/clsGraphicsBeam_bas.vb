@@ -180,8 +180,8 @@ Public MustInherit Class clsGraphicsBeam_bas
     ''' node, along the axis), kurvor the moment (kNm), shear (kN) or deflection (m) there.
     ''' </summary>
     Private Sub LasKurvor(ByVal typ As enumDiagramTyp, ByVal xs As List(Of Single()), ByVal kurvor As List(Of Single()))
-        Dim I1, I2, icrd, NoKurvor, NSEGM As Integer
-        Dim fDx, fDz, a, N, V, M As Single
+        Dim I1, I2, NoKurvor, NSEGM As Integer
+        Dim a, N, V, M As Single
         Dim typx As String = ""
         Dim nodx As List(Of Single) = synolorApp.Construction.NodeList.GetNodeXCoords()
         Dim antalStang As Integer = synolorApp.Construction.NodeList.NoOfElement
@@ -202,17 +202,8 @@ Public MustInherit Class clsGraphicsBeam_bas
         End If
 
         For NSTANG As Integer = 1 To antalStang
-            clsFrame.STDAT(NSTANG, I1, I2, icrd, fDx, fDz, a, a, a, a, "LOAD")
-            L(NSTANG) = CSng(Math.Sqrt(fDx * fDx + fDz * fDz))
-            basLAST13.GenLaster(NSTANG, If(bNedb, clsLoadCombFile.SLS_base_1, clsLoadCombFile.ULS_base_1), NoKurvor)
+            NSEGM = basLAST13.Snittkrafter(NSTANG, If(bNedb, clsLoadCombFile.SLS_base_1, clsLoadCombFile.ULS_base_1), NoKurvor, I1, I2, L(NSTANG))
             With clsFrame.SectionForces
-                .ForceKrd.Init(L(NSTANG))
-                .LSTSNT(NSTANG, fDx, fDz, NoKurvor)
-                NSEGM = .ForceKrd.AntalSegment
-                .SEGVV(NSTANG, NoKurvor, NSEGM, L(NSTANG))
-                .SEGNMV(NSTANG, NoKurvor, NSEGM, "NOLL")
-                NSEGM = .ForceKrd.AntalSegment
-                .SEGNMV(NSTANG, NoKurvor, NSEGM, "SAVE")
 
                 ' Even samples, and 1 mm either side of each load point for the steps there.
                 Dim x As New List(Of Single)

@@ -94,24 +94,26 @@ Public Class clsSectionForces
 
     ''' <summary>
     ''' The end moments and the largest and smallest moment (with positions) of curve K over the
-    ''' member, ends included.
+    ''' member, ends included. The values are kept in locals, so a caller may pass one variable
+    ''' for several outputs.
     ''' </summary>
     Public Sub EXTREM(ByVal K As Integer, ByVal NSEGM As Integer, ByRef Mleft As Single, ByRef Mright As Single, ByRef xMmax As Single, ByRef Mmax As Single, ByRef xMmin As Single, ByRef Mmin As Single)
-        Dim N, V, M As Single
-        Mleft = m_Seg(K, 1).MV
-        Mmax = Mleft : xMmax = m_Seg(K, 1).X
-        Mmin = Mleft : xMmin = xMmax
+        Dim N, V, M, Ml, xMa, Ma, xMi, Mi As Single
+        Ml = m_Seg(K, 1).MV
+        Ma = Ml : xMa = m_Seg(K, 1).X
+        Mi = Ml : xMi = xMa
         For I As Integer = 1 To NSEGM
             Dim s As structSeg = m_Seg(K, I)
             Dim t As New List(Of Single)(Nollstallen(s))
             t.Add(s.DL)
             For Each ti As Single In t
                 Varden(s, ti, N, V, M)
-                If M > Mmax Then Mmax = M : xMmax = s.X + ti
-                If M < Mmin Then Mmin = M : xMmin = s.X + ti
+                If M > Ma Then Ma = M : xMa = s.X + ti
+                If M < Mi Then Mi = M : xMi = s.X + ti
             Next
         Next
-        Varden(m_Seg(K, NSEGM), m_Seg(K, NSEGM).DL, N, V, Mright)
+        Varden(m_Seg(K, NSEGM), m_Seg(K, NSEGM).DL, N, V, M)
+        Mleft = Ml : Mright = M : xMmax = xMa : Mmax = Ma : xMmin = xMi : Mmin = Mi
     End Sub
 
     ''' <summary>Segment values for the current points from the member's end forces and loads.</summary>

@@ -162,6 +162,21 @@ Public Class SLSTests
     End Sub
 
     <Fact>
+    Public Sub ExampleFile_SecondMemberMirrorsTheFirst()
+        ' The example file as the program reads it: two equal spans, so stång 2 gets stång 1's
+        ' effective creep for each curve and its largest deflection.
+        Dim app As clscaeApp = basTestApp.NyApp()
+        app.InputParam.Load(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../examples/tvafack.txt"))
+        app.Construction.GetIndataParam()
+        app.Construction.Calculate.Analys()
+        For kurva As Integer = 1 To 2
+            Assert.Equal(CSng(Res(app, 1, kurva, "fieff")), CSng(Res(app, 2, kurva, "fieff")), 3)
+        Next
+        Dim delta As Single = CSng(Res(app, 1, clsKRVTAB.iKurvamaxMf, "MaxDelta.value"))
+        Assert.Equal(delta, CSng(Res(app, 2, clsKRVTAB.iKurvamaxMf, "MaxDelta.value")), 0.02 * delta)
+    End Sub
+
+    <Fact>
     Public Sub Slab_DeflectsWithTheMinimumReinforcementBySpacing()
         Dim app As clscaeApp = Berakna({0, 5}, 6, platta:=True)
         ' Top minimum: ø16 at 900 mm, per metre of width.

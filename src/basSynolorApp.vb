@@ -12,7 +12,7 @@ Module basSynolorApp
         ' ElementTyp creates the material and the defaults, so it must precede Modifierad.
         synolorApp.Construction.ElementTyp = enumElement.eBetongElement
         synolorApp.frm = New frmMain
-        If args.Length > 0 Then synolorApp.frm.OpenFile(args(0))
+        If args.Length > 0 Then synolorApp.frm.Oppna(args(0))
         Application.Run(synolorApp.frm)
     End Sub
 

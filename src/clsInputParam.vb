@@ -8,30 +8,17 @@ Imports System.IO
 Public Class clsInputParam
 
     Private m_List As New Dictionary(Of String, String)
-    Private m_Modifierad As Boolean
-
-    ''' <summary>
-    ''' True when a stored value has changed since the file was last loaded or saved.
-    ''' </summary>
-    Public ReadOnly Property Modifierad As Boolean
-        Get
-            Return m_Modifierad
-        End Get
-    End Property
 
     Private Function Nyckel(key As enumInPar, row As Integer, col As Integer) As String
         Return key.ToString & vbTab & row.ToString & vbTab & col.ToString
     End Function
 
     Private Sub SetIndataParam(key As enumInPar, value As String, row As Integer, col As Integer)
-        Dim szOld As String = Nothing
-        Dim szKey As String = Nyckel(key, row, col)
-        If Not m_List.TryGetValue(szKey, szOld) OrElse szOld <> value Then m_Modifierad = True
-        m_List(szKey) = value
+        m_List(Nyckel(key, row, col)) = value
     End Sub
 
     ''' <summary>
-    ''' A missing key gives Nothing, and the typed Get functions then return 0 or "".
+    ''' A missing key gives Nothing, and the typed Get functions then return 0.
     ''' </summary>
     Private Function GetIndataParam(key As enumInPar, row As Integer, col As Integer) As String
         Dim value As String = Nothing
@@ -59,24 +46,8 @@ Public Class clsInputParam
         Return value
     End Function
 
-    Public Sub SetIndataParamString(key As enumInPar, value As String, row As Integer, col As Integer)
-        SetIndataParam(key, If(value, "").Replace(vbTab, " ").Replace(vbCr, " ").Replace(vbLf, " "), row, col)
-    End Sub
-
-    Public Function GetIndataParamString(key As enumInPar, row As Integer, col As Integer) As String
-        Return If(GetIndataParam(key, row, col), "")
-    End Function
-
-    ''' <summary>
-    ''' True when the key has been stored for this row and column.
-    ''' </summary>
-    Public Function Finns(key As enumInPar, row As Integer, col As Integer) As Boolean
-        Return m_List.ContainsKey(Nyckel(key, row, col))
-    End Function
-
     Public Sub Clear()
         m_List.Clear()
-        m_Modifierad = False
     End Sub
 
     ''' <summary>
@@ -91,7 +62,6 @@ Public Class clsInputParam
                 m_List(Nyckel(key, CInt(szDel(1)), CInt(szDel(2)))) = szDel(3)
             End If
         Next
-        m_Modifierad = False
     End Sub
 
     Public Sub Save(ByVal szFil As String)
@@ -101,7 +71,6 @@ Public Class clsInputParam
         Next
         szRader.Sort(StringComparer.Ordinal)
         File.WriteAllLines(szFil, szRader, System.Text.Encoding.UTF8)
-        m_Modifierad = False
     End Sub
 
 End Class

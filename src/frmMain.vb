@@ -192,12 +192,6 @@ Public Class frmMain
         txtRapport.Text = synolorApp.Doc.Text
     End Sub
 
-    Public ReadOnly Property RapportText As String
-        Get
-            Return txtRapport.Text
-        End Get
-    End Property
-
     ''' <summary>
     ''' True when the input has changed since it was opened, saved or started. Construction's
     ''' Modifierad is read-and-clear (and pushes the changes into the input store), so the answer
@@ -308,7 +302,7 @@ Public Class frmMain
         End Try
     End Function
 
-    Private Sub Oppna(ByVal szFil As String)
+    Public Sub Oppna(ByVal szFil As String)
         If Not FragaSpara() Then Exit Sub
         Try
             OpenFile(szFil)

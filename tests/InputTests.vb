@@ -7,16 +7,12 @@ Public Class InputTests
         Dim p As New clsInputParam
         p.SetIndataParamInteger(enumInPar.eArmera_rad_Avkortning_UK, 2, 0, 0)
         p.SetIndataParamSingle(enumInPar.eNod_x, 6.25F, 3, 0)
-        p.SetIndataParamString(enumInPar.eSektion_Typ, "T", 0, 1)
-        Assert.True(p.Modifierad)
         Dim szFil As String = Path.GetTempFileName()
         p.Save(szFil)
-        Assert.False(p.Modifierad)
         Dim q As New clsInputParam
         q.Load(szFil)
         Assert.Equal(2, q.GetIndataParamInteger(enumInPar.eArmera_rad_Avkortning_UK, 0, 0))
         Assert.Equal(6.25F, q.GetIndataParamSingle(enumInPar.eNod_x, 3, 0))
-        Assert.Equal("T", q.GetIndataParamString(enumInPar.eSektion_Typ, 0, 1))
         Assert.Equal(0, q.GetIndataParamInteger(enumInPar.eArmera_rad_Avkortning_UK, 1, 0))
         File.Delete(szFil)
     End Sub

@@ -61,7 +61,7 @@ Public Class clsArm
         Dim ss As enumSide
         Dim ZP As Integer
         Dim iSida As Integer
-        Dim X2tmp(10) As Single
+        Dim X2tmp(10) As Integer
         Dim B1 As Integer
         Dim B2 As Integer
         Dim IDUM As Integer
@@ -458,7 +458,7 @@ NEXT_SIDE:
         Dim Right1 As enumSide
         Dim NBAR As Integer
         Dim ARA(10) As Single
-        Dim XG(10) As Single
+        Dim XG(11) As Single
         Dim XS1 As enumEdge
         Dim I As Integer
         Dim IZ1 As Integer

@@ -459,7 +459,8 @@ Public Class clsAsCurtailment
 
                         ' Example: t 4.2–6.0 with area 400 and e 6.0–7.5 with area 600 merge to
                         ' 4.2–7.5 with area 400. A new segment 6.0–7.5 with area 200 carries the
-                        ' excess.
+                        ' excess. With e the smaller, the excess stays on t's own range.
+                        If e.Area < t.Area Then Overskott(t, e, tmp)
                         t.xend = e.xend
                         tmp(iElement) = t
 
@@ -482,6 +483,7 @@ Public Class clsAsCurtailment
 
                     ElseIf Math.Abs(t.xbeg - e.xend) < 0.5! Then
 
+                        If e.Area < t.Area Then Overskott(t, e, tmp)
                         t.xbeg = e.xbeg
                         tmp(iElement) = t
 
@@ -518,6 +520,19 @@ Public Class clsAsCurtailment
         GetGraphics = tmp
 
     End Function
+    ''' <summary>
+    ''' Joining a stored segment t with a new segment e of smaller area: the joined segment carries
+    ''' e's bars, and t's excess stays on t's own range as a segment of its own in tmp.
+    ''' </summary>
+    Private Shared Sub Overskott(ByRef t As structAsGraphics, ByVal e As structAsGraphics, ByVal tmp As List(Of structAsGraphics))
+        Dim r As structAsGraphics = t
+        r.Area = t.Area - e.Area
+        r.NoOfBars = t.NoOfBars - e.NoOfBars
+        tmp.Add(r)
+        t.Area = e.Area
+        t.SumArea = e.SumArea
+        t.NoOfBars = e.NoOfBars
+    End Sub
     ''' <summary>
     ''' Fills caller-sized arrays indexed (side, curtailment). They must cover enumSide.Right and
     ''' both counts, or indexing throws. xTop and xBottom receive X, not XMd.
@@ -628,7 +643,8 @@ Public Class clsAsCurtailment
 
                     Else
 
-                        AsInlagd.Aso = Math.Round(1000 / NoOfBars * Math.PI * fiok ^ 2 / 4, 6)
+                        ' Zero spacing yields zero area, as in GetGraphics.
+                        AsInlagd.Aso = If(NoOfBars = 0, 0, Math.Round(1000 / NoOfBars * Math.PI * fiok ^ 2 / 4, 6))
 
                     End If
 
@@ -684,7 +700,7 @@ Public Class clsAsCurtailment
 
                     Else
 
-                        AsInlagd.Aso = Math.Round(1000 / NoOfBars * Math.PI * fiuk ^ 2 / 4, 6)
+                        AsInlagd.Aso = If(NoOfBars = 0, 0, Math.Round(1000 / NoOfBars * Math.PI * fiuk ^ 2 / 4, 6))
 
                     End If
 

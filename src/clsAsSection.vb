@@ -262,7 +262,7 @@ Public Class clsAsSection
                     .AddWrite(New String() {"A", "F8.1", "F7.1", "F5.0", "F5.0", "F6.0", "I4", "A"}, New Object() {szTextOk(i - 1), MEd, NEd, NEXC * 1000.0, dtop * 1000.0, AreaTop * 1000000.0, NoOfBarsTop, at})
                 Else
                     ASPACE(AreaTop, FI(1), Text)
-                    .AddWrite(New String() {"A", "F8.1", "F7.1", "F5.0", "F6.0", "F6.0", "3X", "A"}, New Object() {szTextOk(i - 1), MEd, NEd, NEXC * 1000.0, dtop * 1000.0, AreaTop * 1000000.0, Text})
+                    .AddWrite(New String() {"A", "F8.1", "F7.1", "F5.0", "F5.0", "F6.0", "3X", "A"}, New Object() {szTextOk(i - 1), MEd, NEd, NEXC * 1000.0, dtop * 1000.0, AreaTop * 1000000.0, Text})
                 End If
                 If BALK Then
                     at = " "

@@ -114,7 +114,7 @@ Public Class clsAsShear
         End If
     End Function
     Public Sub load(ByRef NR As Integer,
-                    ByVal bLeft As Boolean, ByRef X As Single, ByRef D As Single, ByRef VD As Single, ByRef Vrdc As Single, ByRef VS As Single,
+                    ByRef bLeft As Boolean, ByRef X As Single, ByRef D As Single, ByRef VD As Single, ByRef Vrdc As Single, ByRef VS As Single,
                             ByRef Alpha As Single, ByRef TetaDeg As Single, ByRef ASV As Single, ByRef SPB As Single, ByRef SPACE As Single)
         Dim key As structKey : key.Stang = stang : key.nr = NR
         Dim data As structAsShearData

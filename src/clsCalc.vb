@@ -211,7 +211,7 @@ Public Class clsCalc
         With DimSLS
             synolorApp.Doc.AddWrite(New String() {"A", "T55", "F6.2", "A"}, txt(1), .kt)
             synolorApp.Doc.AddWrite(New String() {"A", "T55", "F6.2", "A"}, txt(2), .Zeta)
-            synolorApp.Doc.AddWrite(New String() {"A", "T55", "F6.2", "A"}, txt(3), .fiEff)
+            synolorApp.Doc.AddWrite(New String() {"A", "T55", "F6.2", "A"}, txt(3), synolorApp.Construction.Parametrar.FIeff.num)
             synolorApp.Doc.AddWrite(New String() {"A", "T55", "F6.2", "A"}, txt(4), .ecs * 1000.0, " ‰")
             synolorApp.Doc.AddWrite(New String() {"A", "T55", "F6.2", "A"}, txt(5), .Es * 0.001, " GPa")
             synolorApp.Doc.AddWrite(New String() {"A", "T55", "F6.2", "A"}, txt(6), .Ep * 1000.0, " ‰")
@@ -369,7 +369,7 @@ Public Class clsCalc
             ' xStadie gets a new list rather than Clear, because the previous curve's buffer entry
             ' keeps a reference to the old list. List can be cleared, since only values extracted
             ' from it are stored.
-            Sigmastmax.value = 0
+            Sigmastmax = Nothing
             List.Clear()
             xStadie = New List(Of structStd)
             clsFrame.SectionForces.EXTREM(K, NSEGM, X, X, X, MEdmax, X, MEimax)
@@ -891,6 +891,7 @@ Public Class clsCalc
             clsFrame.SectionForces.NVMX(clsKRVTAB.iKurvaminMf, FO(1), MEdmax, Dummy, Dummy)
             With DimULS
                 ReturnFlag = .SingleReinforced(MEdmax / 1000, Mmax / 1000, h, Nexc)
+                If ReturnFlag <> enumRebarStatusCode.Ok Then Return ReturnFlag
                 ArmSave(4, MEdmax, Mmax)
                 MINDOK = CInt(Math.Max(MINDOK, .AsTop.NoOfBars))
             End With
@@ -1085,7 +1086,7 @@ Public Class clsCalc
                         xDiffBr = 1000000
                         ' Samples at steps of xbr2/29 and keeps the point where the two curves
                         ' differ least.
-                        For i1 = 1 To segmbr
+                        For i1 = 0 To segmbr - 1
                             xcof = xbr2 * i1 / (segmbr - 1)
                             xBrDiff = Math.Abs(synolorMath.YPOLY(xcof, CrvbrP1, 3) - synolorMath.YPOLY(xcof, CrvbrP2, 3))
                             If xBrDiff < xDiffBr Then

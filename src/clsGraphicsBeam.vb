@@ -265,7 +265,8 @@ Public Class clsGraphicsBeam
                 .zstartpaper = zstart
             }
 
-            ' Dimension lines use span lengths as stored, without LutandeMatt.
+            ' Dimension lines use the sloped span lengths, as the bars and the scale do.
+            msp = synolorApp.Construction.LutandeMatt(msp)
             newobject.Mattlinje(xyscalegeom, msp, False)
 
             drawObjects.Add(newobject)

@@ -95,6 +95,35 @@ Public Class GraphicsTests
     End Sub
 
     <Fact>
+    Public Sub Curtailment_SlopedBeamDimensionedAlongTheSlope()
+        basTestApp.NyApp()
+        synolorApp.Construction.Lutning.num = 20
+        synolorApp.Construction.Calculate.Analys()
+        ' Bars and dimension lines both run along the sloped spans, 6 m / cos 20° = 6.39 m.
+        Dim matt = Etiketter(Skapa(New clsGraphicsBeam, enumGraphics.eCurtailmentDiagram), "m")
+        Assert.Equal({6.39F, 6.39F}, matt.Select(Function(p) p.Key))
+        Assert.InRange(matt(1).Value.xstartpaper + matt(1).Value.xstartgeom, NodX(1) - 1, NodX(1) + 1)
+    End Sub
+
+    <Fact>
+    Public Sub GetGraphics_JoinedTopBarsKeepTheSmallerCountOverBoth()
+        basTestApp.NyApp()
+        synolorApp.Construction.Calculate.AsTop.fi = 0.016F
+        With synolorApp.Construction.Arm
+            .Init()
+            ' Three top bars from 4.5 m to the middle support meet two bars from it to 7.5 m.
+            .Stang = 1
+            .Curtailment.save(enumEdge.top, enumSide.Right, 1, 1, 0, 0, 4.5F, 0, False, 3)
+            .Stang = 2
+            .Curtailment.save(enumEdge.top, enumSide.Left, 1, 1, 0, 0, 1.5F, 0, False, 2)
+            Dim g = .Curtailment.GetGraphics(2, New List(Of Single) From {0, 6, 12})
+            ' Two bars run from 4.5 to 7.5 m and the third ends at the support.
+            Assert.Equal(2, g.Count)
+            Assert.Equal({4.5F, 7.5F, 2, 4.5F, 6.0F, 1}, {g(0).xbeg, g(0).xend, g(0).NoOfBars, g(1).xbeg, g(1).xend, g(1).NoOfBars})
+        End With
+    End Sub
+
+    <Fact>
     Public Sub Diagrams_MomentLargestAtTheMiddleSupportShearAndDeflection()
         Dim g As clsGraphicsBeam = Beraknad()
         Dim m = Etiketter(Skapa(g, enumGraphics.eMomentDiagram), "kNm")

@@ -184,6 +184,10 @@ Public Class SLSTests
         Dim r() As Single = Intervall(app, 1)
         Assert.True(r(1) >= amin * 0.999)
         Assert.True(CSng(Res(app, 1, 1, "MaxDelta.value")) > 0)
+        ' Two spans: the top at the outer supports holds only the empty entry, with no area.
+        app = Berakna({0, 5, 10}, 5, platta:=True, p:=2)
+        Assert.InRange(Intervall(app, 1)(1), 0.0F, 0.001F)
+        Assert.InRange(CSng(Res(app, 1, 2, "MaxDelta.value")), 0.0001F, 0.02F)
     End Sub
 
 End Class

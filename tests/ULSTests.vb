@@ -151,6 +151,36 @@ Public Class ULSTests
     End Sub
 
     <Fact>
+    Public Sub Curtailment_WholeBarGroupsUpToTenASide()
+        Uppsatt(enumTvarSnittsTyper.eRegtangulart, 0.5F, 0.3F)
+        Dim inp(3, 10) As Integer
+        For i As Integer = 1 To 10
+            inp(1, i) = 2
+        Next
+        With synolorApp.Construction.Arm
+            .Init()
+            .Stang = 1
+            ' Top left: 20 bars in the ten groups of two entered for type 3; bottom: 10 bars in two
+            ' stages; top right: 2 bars, one group.
+            .AsSection.save(1, 0, 0, 0, 0, 20, 0.05F, 0, 0.45F, 1, {0, 20}, 0, {0})
+            .AsSection.save(2, 0, 100, 0, 0, 0, 0.05F, 10, 0.45F, 0, {0}, 1, {0, 10})
+            .AsSection.save(3, 0, 0, 0, 0, 2, 0.05F, 0, 0.45F, 1, {0, 2}, 0, {0})
+            .INARMB({0, 3, 1, 0}, inp, 2, 2, 0.5F)
+            .SLUAVK(synolorApp.Construction.Section, 1, 6.0F)
+            Dim n, n2 As Integer, m, m2, x, lb, bars, bars2 As Single, reached As Boolean
+            .Curtailment.load(enumEdge.top, enumSide.Left, 10, n, m, x, x, lb, reached, bars)
+            Assert.Equal(10, n)
+            Assert.Equal(3.0F, x)
+            ' Whole bars, 3 and 7, that sum to ten, and the first group's moment share is nil.
+            .Curtailment.load(enumEdge.bottom, enumSide.Left, 1, n, m, x, x, lb, reached, bars)
+            .Curtailment.load(enumEdge.bottom, enumSide.Left, 2, n2, m2, x, x, lb, reached, bars2)
+            Assert.Equal({2.0F, 3, 7}, {n, bars, bars2})
+            Assert.Equal(0.0F, m, 3)
+            Assert.Equal(30.0F, m2, 3)
+        End With
+    End Sub
+
+    <Fact>
     Public Sub InputKeys_StoreAndLoadRoundTrip()
         Uppsatt(enumTvarSnittsTyper.eT_tvarsnitt, 0.6F, 0.25F, 0.8F, 0.1F)
         With synolorApp.Construction

@@ -52,7 +52,7 @@ Public Class clsArm
         Dim R2 As Single
         Dim APLA(4, 2) As Single
         Dim FAK(4) As Single
-        Dim h2 As Single
+        Dim MEd As Single
         Dim I As Integer
         Dim AB(10) As Single
         Dim AA As Integer
@@ -82,12 +82,12 @@ Public Class clsArm
         For iSide = 1 To 3
             bTab = iSide <> 2
             If bTab Then
-                AsSection.load(iSide, R2, h2, R2, R2, AA, R2, IDUM, R2, B1, AB, IDUM, ST)
+                AsSection.load(iSide, R2, MEd, R2, R2, AA, R2, IDUM, R2, B1, AB, IDUM, ST)
                 ' Top sides keep at least GENOK bars and the bottom side's IATYP, and never fewer
                 ' than 2.
                 B2 = Math.Max(GENOK, Math.Max(IATYP(2), 2))
             Else
-                AsSection.load(iSide, R2, h2, R2, R2, IDUM, R2, AA, R2, IDUM, ST, B1, AB)
+                AsSection.load(iSide, R2, MEd, R2, R2, IDUM, R2, AA, R2, IDUM, ST, B1, AB)
                 ' The bottom keeps at least GENUK and both top IATYP, and about a quarter of its
                 ' bars rounded up: AA = 5 gives Round(1.74) = 2, and AA = 8 gives 2.
                 B2 = Math.Max(GENUK, Math.Max(IATYP(1), Math.Max(IATYP(3), Math.Max(Math.Round(AA / 4 + 0.49), 2))))
@@ -160,12 +160,12 @@ Public Class clsArm
             ' The last group takes the remaining bars, so the groups sum to AA.
             X2tmp(ZP) = REST
 NEXT_SIDE:
-            ' Walking down from the last group, RHOMIN for group iSida is h2 times the share of
-            ' bars in the groups before it. Example: h2 = 100, AA = 10, groups 2, 3, 5 save 50 for
+            ' Walking down from the last group, RHOMIN for group iSida is MEd times the share of
+            ' bars in the groups before it. Example: MEd = 100, AA = 10, groups 2, 3, 5 save 50 for
             ' iSida 3, 20 for 2 and 0 for 1.
-            RHOMIN = h2
+            RHOMIN = MEd
             For iSida = ZP To 1 Step -1
-                RHOMIN = RHOMIN - h2 * X2tmp(iSida) / AA
+                RHOMIN = RHOMIN - MEd * X2tmp(iSida) / AA
                 Dim FS As Single
                 Dim XS2 As enumSide
                 Dim X1 As Boolean
@@ -208,7 +208,7 @@ NEXT_SIDE:
         Dim CRAP As Single
         Dim ARA(10) As Single
         Dim I, AV, ZP, B2 As Integer
-        Dim RHOMIN, m_height, AA As Single
+        Dim RHOMIN, AREA, AA As Single
         Dim X2(3) As Single
         Dim XX(5) As Single
         Dim AMIN As Single
@@ -235,46 +235,46 @@ NEXT_SIDE:
         For isida = 1 To 3
             bTab = isida <> 2
             If bTab Then
-                AsSection.load(isida, CRAP, AA, m_height, CRAP, B2, CRAP, B2, CRAP, B2, ARA, B2, ARA)
+                AsSection.load(isida, CRAP, AA, AREA, CRAP, B2, CRAP, B2, CRAP, B2, ARA, B2, ARA)
                 ' The top minimum is GENOK bars of diameter fi (area pi*fi^2/4 each), or the
                 ' bottom side's X2 if that is larger.
                 AMIN = Math.Max(GENOK * Math.PI * basSynolorApp.synolorApp.Construction.Calculate.AsTop.fi ^ 2 / 4,
                                  X2(2))
             Else
-                AsSection.load(isida, CRAP, AA, CRAP, m_height, B2, CRAP, B2, CRAP, B2, ARA, B2, ARA)
+                AsSection.load(isida, CRAP, AA, CRAP, AREA, B2, CRAP, B2, CRAP, B2, ARA, B2, ARA)
                 ' The bottom minimum is the largest of both top X2, a quarter of its own amount,
                 ' and one bar area divided by 2*H.
-                AMIN = Math.Max(X2(1), Math.Max(X2(3), Math.Max(m_height / 4,
+                AMIN = Math.Max(X2(1), Math.Max(X2(3), Math.Max(AREA / 4,
                                 1 / H / 2 * Math.PI * basSynolorApp.synolorApp.Construction.Calculate.AsBottom.fi ^ 2 / 4)))
             End If
             ' Side 2 is always curtailed. A top side is curtailed only when AA or AMIN is nonzero;
             ' otherwise it gets one empty construction-reinforcement entry.
             If isida = 2 Or Math.Abs(AA) > 0.01 Or AMIN > 0.000001 Then
                 '== FALLET MED MIN ARMERING = SPÄNNARMERING (= MAXIMIMOMENT)
-                If m_height <= AMIN Then
+                If AREA <= AMIN Then
                     ZP = 1
                     XX(1) = AMIN
-                    m_height = AMIN
+                    AREA = AMIN
                 ElseIf AVKTYP(isida) = 0 Then
                     ZP = 1
-                    XX(1) = m_height
+                    XX(1) = AREA
                 ElseIf AVKTYP(isida) = 1 Then
                     ZP = 2
-                    XX(1) = Math.Max(AMIN, m_height / 2)
+                    XX(1) = Math.Max(AMIN, AREA / 2)
                 ElseIf AVKTYP(isida) = 2 Then
                     ZP = 3
-                    XX(1) = Math.Max(AMIN, m_height / 2)
-                    XX(2) = m_height / 4
+                    XX(1) = Math.Max(AMIN, AREA / 2)
+                    XX(2) = AREA / 4
                 ElseIf AVKTYP(isida) = 3 Then
                     ZP = 4
-                    XX(1) = Math.Max(AMIN, m_height / 4)
-                    XX(2) = m_height / 4
-                    XX(3) = m_height / 4
+                    XX(1) = Math.Max(AMIN, AREA / 4)
+                    XX(2) = AREA / 4
+                    XX(3) = AREA / 4
                 End If
 
-                ' The last group takes what is left of m_height after the others.
+                ' The last group takes what is left of AREA after the others.
                 If ZP > 1 Then
-                    CRAP = m_height
+                    CRAP = AREA
                     For I = 1 To ZP - 1
                         CRAP = CRAP - XX(I)
                     Next
@@ -285,7 +285,7 @@ NEXT_SIDE:
                 ' groups before AV.
                 RHOMIN = AA
                 For AV = ZP To 1 Step -1
-                    RHOMIN = RHOMIN - AA * XX(AV) / m_height
+                    RHOMIN = RHOMIN - AA * XX(AV) / AREA
                     If bTab Then
                         With basSynolorApp.synolorApp.Construction.Calculate
                             FS = .AsTop.lb(.AsTop.fyd)
@@ -298,9 +298,9 @@ NEXT_SIDE:
 
                     If bTab Then
                         If (isida = 1) Then
-                            I = 1
+                            I = enumSide.Left
                         Else
-                            I = 2
+                            I = enumSide.Right
                         End If
                         ' iSize is 1000 divided by the number of bars in the group (amount / bar
                         ' area). Example: fi = 10, XX = 500 gives 500/78.5 = 6.4 bars, so iSize is
@@ -591,7 +591,7 @@ End Class
 ''' </summary>
 Public Class clsAvkortning
     Public Lista As clsAlternativLista
-    Private Sub Class_Initialize_Renamed()
+    Private Sub Class_Initialize()
         Lista = New clsAlternativLista
         With Lista
             .MaxAntal = 3
@@ -602,7 +602,7 @@ Public Class clsAvkortning
         End With
     End Sub
     Public Sub New()
-        Class_Initialize_Renamed()
+        Class_Initialize()
     End Sub
 
 End Class

@@ -17,10 +17,10 @@ Module basbbkavk2
 		Dim NDEGM, NPK, I, ZLOPP As Integer
 		Dim X1, X2 As Single
 		Dim XS, DL As Single
-		Dim VV, QZV, QZH As Single
+		Dim VV, MV, QZV As Single
 		Dim XMIN, XMAX As Single
 		Dim J, K As Integer
-		Dim X, F, G As Single
+		Dim X, MP, QZH As Single
 		Dim DCOEF(4) As Single
 		Dim XR(4) As Single
 
@@ -31,7 +31,7 @@ Module basbbkavk2
 		NSKAR = 0
         For ZLOPP = 1 To NSEGM
 
-            clsFrame.SectionForces.load(KURVA, ZLOPP, XS, DL, X, VV, QZV, X, X, QZH, G, X, X, F)
+            clsFrame.SectionForces.load(KURVA, ZLOPP, XS, DL, X, VV, MV, X, X, QZV, QZH, X, X, MP)
             ' X1 and X2 bound the part of [A, B] that lies in this segment, in local coordinates
             ' measured from XS.
             X1 = Max(0.0, A - XS)
@@ -52,22 +52,22 @@ Module basbbkavk2
                         ' Cubic for moment minus level, in the same form DRGKUR builds from the
                         ' same argument positions. Its roots are the local positions where the
                         ' moment equals XX.
-                        DCOEF(1) = QZV - XX
+                        DCOEF(1) = MV - XX
                         DCOEF(2) = VV
-                        DCOEF(3) = -QZH / 2.0#
-                        DCOEF(4) = -(G - QZH) / (6.0F * DL)
+                        DCOEF(3) = -QZV / 2.0#
+                        DCOEF(4) = -(QZH - QZV) / (6.0F * DL)
                         NDEGM = 3
                         ZERPOL(DCOEF, NDEGM, XR, K)
                         ' Restoring the constant term makes the polynomial give the moment itself,
                         ' here at the segment end.
-                        DCOEF(1) = QZV
+                        DCOEF(1) = MV
                         NDEGM = 3
                         X = YPOLY(DL, DCOEF, NDEGM)
 
-                        ' F is the step at the segment end. If the level lies between the values
+                        ' MP is the step at the segment end. If the level lies between the values
                         ' before and after the step, the curve crosses it at DL, which the cubic
                         ' roots would miss.
-                        If (Min(X, X - F) <= XX) And (XX <= Max(X, X - F)) Then
+                        If (Min(X, X - MP) <= XX) And (XX <= Max(X, X - MP)) Then
                             K += 1
                             XR(K) = DL
                         End If
@@ -281,7 +281,7 @@ Module basbbkavk2
         SL0 = (X2 - X1) / NDEG
         XX = X1 - XS
         For I = 1 To NDEG + 1
-            XP = CSng(I - 1) * SL0 + XX
+            XP = (I - 1) * SL0 + XX
             DCOEF(I) = YPOLY(XP, F, 3)
             XP = XS + XP
             ' The sample position is moved by ALFUN + AF in the direction of TECKEN.

@@ -6,7 +6,6 @@ Option Explicit On
 ''' the left end of the span for both sides, since GetGraphics adds it to the span start.
 ''' </summary>
 Public Class clsAsCurtailment
-    Inherits System.Object
 
     Public Structure structAsGraphics
         Dim Edge As enumEdge
@@ -295,9 +294,9 @@ Public Class clsAsCurtailment
 
     End Sub
     ''' <summary>
-    ''' xkrd needs NoOfElements + 1 node coordinates, since span due runs from xkrd(due - 1) to
-    ''' xkrd(due). The result holds absolute segments: top bars per side and one bottom segment per
-    ''' curtailment.
+    ''' xkrd needs NoOfElements + 1 node coordinates, since span iStang runs from xkrd(iStang - 1)
+    ''' to xkrd(iStang). The result holds absolute segments: top bars per side and one bottom segment
+    ''' per curtailment.
     ''' </summary>
     Public Function GetGraphics _
         (ByVal NoOfElements As Integer, _
@@ -307,16 +306,16 @@ Public Class clsAsCurtailment
         Dim fiTop As Single = synolorApp.Construction.Calculate.AsTop.fi
         Dim fiBottom As Single = synolorApp.Construction.Calculate.AsBottom.fi
 
-        For due As Integer = 1 To NoOfElements
+        For iStang As Integer = 1 To NoOfElements
 
             ' Top count is the larger of the two sides. Numbers missing on the shorter side simply
             ' fail to load.
             Dim NoOfCurtTop As Integer = _
-                Math.Max(Me.NoOfCurt(due, enumEdge.top, enumSide.Left), _
-                         Me.NoOfCurt(due, enumEdge.top, enumSide.Right))
+                Math.Max(Me.NoOfCurt(iStang, enumEdge.top, enumSide.Left), _
+                         Me.NoOfCurt(iStang, enumEdge.top, enumSide.Right))
             ' Bottom uses the left count only. Each bottom curtailment becomes one segment from
             ' the left X to the right X.
-            Dim NoOfCurtBottom As Integer = Me.NoOfCurt(due, enumEdge.bottom, enumSide.Left)
+            Dim NoOfCurtBottom As Integer = Me.NoOfCurt(iStang, enumEdge.bottom, enumSide.Left)
 
             For iSide As enumSide = enumSide.Left To enumSide.Right
 
@@ -330,7 +329,7 @@ Public Class clsAsCurtailment
                     s.Edge = enumEdge.top
                     s.fi = fiTop
 
-                    If Me.load(due, enumEdge.top, iSide, iCurt, s.xend, s.NoOfBars) Then
+                    If Me.load(iStang, enumEdge.top, iSide, iCurt, s.xend, s.NoOfBars) Then
 
                         ' Beam: n bars × πφ²/4, so 3 bars φ12 give 339.3. Slab: area per 1000 of
                         ' width, so φ12 at 150 gives 1000/150 × 113.1 = 754.0.
@@ -357,13 +356,13 @@ Public Class clsAsCurtailment
                         ' 1.5 give 6.0–7.5. Right bars run from start + X to the span end.
                         If iSide = enumSide.Left Then
 
-                            s.xbeg = xkrd(due - 1)
+                            s.xbeg = xkrd(iStang - 1)
                             s.xend += s.xbeg
 
                         Else
 
-                            s.xbeg = xkrd(due - 1) + s.xend
-                            s.xend = xkrd(due)
+                            s.xbeg = xkrd(iStang - 1) + s.xend
+                            s.xend = xkrd(iStang)
 
                         End If
 
@@ -391,11 +390,11 @@ Public Class clsAsCurtailment
 
                 For iSide As enumSide = enumSide.Left To enumSide.Right
 
-                    Dim mcrt As Single
+                    Dim X As Single
 
                     ' Left X sets xbeg and right X sets xend. Area and NoOfBars come from the last
                     ' side that loaded.
-                    If Me.load(due, enumEdge.bottom, iSide, iCurt, mcrt, s.NoOfBars) Then
+                    If Me.load(iStang, enumEdge.bottom, iSide, iCurt, X, s.NoOfBars) Then
 
                         If clsSecType.beam Then
 
@@ -417,7 +416,7 @@ Public Class clsAsCurtailment
 
                         If iSide = enumSide.Left Then
 
-                            s.xbeg = xkrd(due - 1) + mcrt
+                            s.xbeg = xkrd(iStang - 1) + X
                             ' The running total advances only on the left side, so each
                             ' curtailment is counted once.
                             SumAreaBottom += s.Area
@@ -425,7 +424,7 @@ Public Class clsAsCurtailment
 
                         Else
 
-                            s.xend = xkrd(due - 1) + mcrt
+                            s.xend = xkrd(iStang - 1) + X
 
                         End If
 
@@ -720,45 +719,43 @@ Public Class clsAsCurtailment
     ''' </summary>
     Public Sub JustArmering(ByRef LENGD As Single)
 
-        Dim iCurt As Integer
+        Dim iNoOfCurt As Integer
         Dim NoOfBars As Integer
+        Dim MEdCurt As Single
+        Dim XMd As Single
         Dim X As Single
-        Dim XVS As Single
         Dim LB As Single
-        Dim LBs As Single
         Dim MavkLTMd As Boolean
 
-        ' Arguments map by position, shifted against the local names: iCurt gets NoOfCurt, X gets
-        ' MEdCurt, XVS gets XMd, LB gets X and LBs gets LB.
-        Call Me.load(enumEdge.bottom, enumSide.Left, 1, iCurt, X, XVS, LB, LBs, MavkLTMd, NoOfBars)
+        Call Me.load(enumEdge.bottom, enumSide.Left, 1, iNoOfCurt, MEdCurt, XMd, X, LB, MavkLTMd, NoOfBars)
 
-        If LB > 0 Then LB = 0
+        If X > 0 Then X = 0
 
         ' XMd becomes the stored LB on the left and LENGD minus it on the right, so LENGD 6.0 with
         ' LB 0.4 gives 5.6.
-        If XVS > 0 Then XVS = LBs
+        If XMd > 0 Then XMd = LB
 
-        Call Me.save(enumEdge.bottom, enumSide.Left, 1, iCurt, X, XVS, LB, LBs, MavkLTMd, NoOfBars)
+        Call Me.save(enumEdge.bottom, enumSide.Left, 1, iNoOfCurt, MEdCurt, XMd, X, LB, MavkLTMd, NoOfBars)
 
         ' save always writes, so a missing right record is created from the values the locals
         ' still hold from the left side.
-        Call Me.load(enumEdge.bottom, enumSide.Right, 1, iCurt, X, XVS, LB, LBs, MavkLTMd, NoOfBars)
+        Call Me.load(enumEdge.bottom, enumSide.Right, 1, iNoOfCurt, MEdCurt, XMd, X, LB, MavkLTMd, NoOfBars)
 
-        If LB < LENGD Then LB = LENGD
+        If X < LENGD Then X = LENGD
 
-        If XVS < LENGD Then XVS = LENGD - LBs
+        If XMd < LENGD Then XMd = LENGD - LB
 
-        Call Me.save(enumEdge.bottom, enumSide.Right, 1, iCurt, X, XVS, LB, LBs, MavkLTMd, NoOfBars)
+        Call Me.save(enumEdge.bottom, enumSide.Right, 1, iNoOfCurt, MEdCurt, XMd, X, LB, MavkLTMd, NoOfBars)
 
     End Sub
     Public Sub PRNARM()
 
         Dim iCurt As Integer
         Dim iNoOfCurt As Integer
+        Dim MEdCurt As Single
+        Dim XMd As Single
         Dim X As Single
-        Dim XVS As Single
         Dim LB As Single
-        Dim LBs As Single
         Dim MavkLTMd As Boolean
         Dim jj As Integer
 
@@ -774,16 +771,16 @@ Public Class clsAsCurtailment
 
                     ' This overwrites iNoOfCurt, but the For bound was read on entry, so the loop
                     ' count does not change. jj receives NoOfBars rounded to Integer.
-                    Call Me.load(eEdge, eSide, iCurt, iNoOfCurt, XVS, X, LB, LBs, MavkLTMd, jj)
+                    Call Me.load(eEdge, eSide, iCurt, iNoOfCurt, MEdCurt, XMd, X, LB, MavkLTMd, jj)
 
                     Debug.Print(eEdge.ToString + vbTab + _
                                 eSide.ToString + vbTab + _
                                 iCurt.ToString + vbTab + _
                                 iNoOfCurt.ToString + vbTab + _
-                                XVS.ToString("#.0") + vbTab + _
+                                MEdCurt.ToString("#.0") + vbTab + _
+                                XMd.ToString("#.0") + vbTab + _
                                 X.ToString("#.0") + vbTab + _
-                                LB.ToString("#.0") + vbTab + _
-                                LBs.ToString("#.00") + vbTab + _
+                                LB.ToString("#.00") + vbTab + _
                                 jj.ToString)
 
                 Next

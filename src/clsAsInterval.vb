@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 Public Class clsAsInterval
-    Inherits System.Object
 
     Public Property stang As Integer
     Private list As New Dictionary(Of structKey, structData)

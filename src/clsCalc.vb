@@ -18,7 +18,6 @@ Public Class clsCalc
     ''' </summary>
     Private NINP(20) As Integer
     Private NKurvor As Integer
-    Private bBeamSection As Single
     Private h As Single
     Private bw As Single
     Private Nexc As Single
@@ -138,7 +137,7 @@ Public Class clsCalc
         ' duplicate keys.
         ResNedbojningInit()
         Dim NoKurvor As Integer
-        For NSTANG = 1 To CInt(synolorApp.Construction.NodeList.NoOfElement)
+        For NSTANG = 1 To synolorApp.Construction.NodeList.NoOfElement
             Dim RSTAT As enumRebarStatusCode
 
             synolorApp.Construction.Arm.Stang = NSTANG
@@ -218,7 +217,7 @@ Public Class clsCalc
         End With
 
         ' STDAT is called again because fDx and fDz still hold the last member's values from Calc.
-        For NSTANG = 1 To CInt(synolorApp.Construction.NodeList.NoOfElement)
+        For NSTANG = 1 To synolorApp.Construction.NodeList.NoOfElement
             synolorApp.Construction.Arm.Stang = NSTANG
             Call clsFrame.STDAT(NSTANG, I1, I2, icrd, fDx, fDz, xkrd, xkrd, xkrd, xkrd, "LOAD") 'Danar randvillkor
             Length = Math.Sqrt(fDx * fDx + fDz * fDz)
@@ -363,7 +362,7 @@ Public Class clsCalc
 
         Dim MEdmax As Single
         Dim MEimax As Single
-        Dim MidIndex As Single
+        Dim MEdMaxAbs1 As Single
         For K = 1 To NKurvor
 
             ' xStadie gets a new list rather than Clear, because the previous curve's buffer entry
@@ -385,12 +384,12 @@ Public Class clsCalc
             Else
                 If K = 1 Then
                     DimSLS.fiEff = FIMAX
-                    MidIndex = MEdMaxAbs
+                    MEdMaxAbs1 = MEdMaxAbs
                 Else
                     If Math.Abs(MEdMaxAbs) < 0.001 Then
                         DimSLS.fiEff = FIMAX
                     Else
-                        DimSLS.fiEff = MidIndex * FIMAX / MEdMaxAbs
+                        DimSLS.fiEff = MEdMaxAbs1 * FIMAX / MEdMaxAbs
                     End If
                 End If
             End If
@@ -543,7 +542,7 @@ Public Class clsCalc
 
     Public Sub BEREI(ByRef KURVA As Integer,
                      ByRef NEXC As Single)
-        Dim A11 As Single = Nothing
+        Dim AL As Single = Nothing
         Dim AU As Single = Nothing
         Dim DU As Single = Nothing
         Dim DL As Single = Nothing
@@ -552,12 +551,12 @@ Public Class clsCalc
         For I1 = 0 To Me.List.Count - 1
 
             Dim est As structMEI = List(I1)
-            synolorApp.Construction.Arm.Interval.load(est.xend, DU, AU, DL, A11)
+            synolorApp.Construction.Arm.Interval.load(est.xend, DU, AU, DL, AL)
             NEG = est.MEd < 0
             With DimSLS
                 .AsTop.Area = AU
                 .AsTop.d = DU
-                .AsBottom.Area = A11
+                .AsBottom.Area = AL
                 .AsBottom.d = DL
                 .CalcStiffnesStdI(h)
                 Select Case est.std
@@ -609,32 +608,30 @@ Public Class clsCalc
     ''' </summary>
     Public Sub BERDEL(ByRef RNDVLK As Integer,
                       ByVal lengd As Single)
-        Dim LENGTH As Single
+        Dim DL As Single
         Dim Acum As Single = 0
         Dim Aint As Single
         Dim Sumint As Single
-        Dim DeltaRelCenter As Single
+        Dim LeftAlpha As Single
 
         For i = 0 To Me.List.Count - 1
             Dim est As structMEI = List(i)
-            LENGTH = est.xend - est.xbeg
-            Aint = est.MEi * LENGTH
+            DL = est.xend - est.xbeg
+            Aint = est.MEi * DL
             Acum = Aint + Acum
             ' First moment of curvature about x = 0, with the segment midpoint as lever arm.
-            Sumint = Aint * (est.xbeg + LENGTH / 2) + Sumint
+            Sumint = Aint * (est.xbeg + DL / 2) + Sumint
             est.Alpha = Acum
             est.Delta = Sumint
             List(i) = est
         Next
 
-        DeltaRelCenter = 0
-
         ' Left-end rotation that makes the deflection at the right end zero.
-        DeltaRelCenter = Acum - Sumint / lengd
+        LeftAlpha = Acum - Sumint / lengd
         'Alpha reverse and Integrate delta(x) from left end(0) to right end (l).
         For i = 0 To Me.List.Count - 1
             Dim est As structMEI = List(i)
-            est.Alpha = -est.Alpha + DeltaRelCenter
+            est.Alpha = -est.Alpha + LeftAlpha
             If i = 0 Then
                 est.Delta = 0
             Else
@@ -816,7 +813,7 @@ Public Class clsCalc
         Dim MINDUK As Integer
         Dim MINDOK As Integer
         Dim LENGD As Single
-        Dim MEdmax As Single
+        Dim NEd As Single
         Dim MVmax As Single
         Dim MHmax As Single
         Dim FO(2) As Single
@@ -859,28 +856,27 @@ Public Class clsCalc
             MINDUK = 0
         End If
         clsFrame.SectionForces.EXTREM(clsKRVTAB.iKurvaminMv, NSEGM, MVmax, Dummy, Dummy, Dummy, Dummy, Dummy)
-        ' NVMX's third output is the normal force, so MEdmax holds NEd at x = 0 here.
-        ' SingleReinforced and ArmSave take it as their normal force argument.
-        clsFrame.SectionForces.NVMX(clsKRVTAB.iKurvaminMv, 0, MEdmax, Dummy, Dummy)
+        ' NVMX's third output is the normal force at x = 0.
+        clsFrame.SectionForces.NVMX(clsKRVTAB.iKurvaminMv, 0, NEd, Dummy, Dummy)
         With DimULS
-            ReturnFlag = .SingleReinforced(MEdmax / 1000, MVmax / 1000, h, Nexc)
+            ReturnFlag = .SingleReinforced(NEd / 1000, MVmax / 1000, h, Nexc)
             If ReturnFlag <> enumRebarStatusCode.Ok Then
                 Return ReturnFlag
             Else
                 ' Case numbers for AsSection.save: 1 left end, 3 right end, 4 negative span
                 ' moment, 2 positive span moment.
-                ArmSave(1, MEdmax, MVmax)
+                ArmSave(1, NEd, MVmax)
             End If
         End With
 
         clsFrame.SectionForces.EXTREM(clsKRVTAB.iKurvaminMh, NSEGM, Dummy, MHmax, Dummy, Dummy, Dummy, Dummy)
-        clsFrame.SectionForces.NVMX(clsKRVTAB.iKurvaminMh, LENGD, MEdmax, Dummy, Dummy)
+        clsFrame.SectionForces.NVMX(clsKRVTAB.iKurvaminMh, LENGD, NEd, Dummy, Dummy)
         With DimULS
-            ReturnFlag = .SingleReinforced(MEdmax / 1000, MHmax / 1000, h, Nexc)
+            ReturnFlag = .SingleReinforced(NEd / 1000, MHmax / 1000, h, Nexc)
             If ReturnFlag <> enumRebarStatusCode.Ok Then
                 Return ReturnFlag
             Else
-                ArmSave(3, MEdmax, MHmax)
+                ArmSave(3, NEd, MHmax)
             End If
         End With
 
@@ -888,23 +884,23 @@ Public Class clsCalc
         ' The negative span moment is designed only when present. Its top bar count becomes a
         ' lower bound for MINDOK.
         If Mmax < 0 Then
-            clsFrame.SectionForces.NVMX(clsKRVTAB.iKurvaminMf, FO(1), MEdmax, Dummy, Dummy)
+            clsFrame.SectionForces.NVMX(clsKRVTAB.iKurvaminMf, FO(1), NEd, Dummy, Dummy)
             With DimULS
-                ReturnFlag = .SingleReinforced(MEdmax / 1000, Mmax / 1000, h, Nexc)
+                ReturnFlag = .SingleReinforced(NEd / 1000, Mmax / 1000, h, Nexc)
                 If ReturnFlag <> enumRebarStatusCode.Ok Then Return ReturnFlag
-                ArmSave(4, MEdmax, Mmax)
-                MINDOK = CInt(Math.Max(MINDOK, .AsTop.NoOfBars))
+                ArmSave(4, NEd, Mmax)
+                MINDOK = Math.Max(MINDOK, .AsTop.NoOfBars)
             End With
         End If
         clsFrame.SectionForces.EXTREM(clsKRVTAB.iKurvamaxMf, NSEGM, Dummy, Dummy, FO(2), Mmax, Dummy, Dummy)
-        clsFrame.SectionForces.NVMX(clsKRVTAB.iKurvamaxMf, FO(2), MEdmax, Dummy, Dummy)
+        clsFrame.SectionForces.NVMX(clsKRVTAB.iKurvamaxMf, FO(2), NEd, Dummy, Dummy)
         With DimULS
 
-            ReturnFlag = .SingleReinforced(MEdmax / 1000, Mmax / 1000, h, Nexc)
+            ReturnFlag = .SingleReinforced(NEd / 1000, Mmax / 1000, h, Nexc)
             If ReturnFlag <> enumRebarStatusCode.Ok Then
                 Return ReturnFlag
             Else
-                ArmSave(2, MEdmax, Mmax)
+                ArmSave(2, NEd, Mmax)
             End If
         End With
 
@@ -971,10 +967,10 @@ Public Class clsCalc
         Dim alpha As Single = synolorApp.Construction.Parametrar.AlphaBygel.num
         Dim TETAgrad As Single = synolorApp.Construction.Parametrar.TetaDeg
 
-        Dim V As Single
+        Dim X As Single
+        Dim NEd As Single
+        Dim VEd As Single
         Dim MEd As Single
-        Dim Ned As Single
-        Dim Mfl As Single
         Dim FMtxt As enumAsvFmStatusCode ' Flag för fackverksmodellens giltighetsområde
         Dim Mcentrumlinje As Single = 0
         Dim d As Single
@@ -989,31 +985,31 @@ Public Class clsCalc
                     ' With LSTOK "J" the force point is the segment end farther from the support;
                     ' otherwise it is the nearer end. The right side mirrors this.
                     If LSTOK = "J" Then
-                        V = .Shear.xend(irad)
+                        X = .Shear.xend(irad)
                     Else
-                        V = .Shear.xbeg(irad)
+                        X = .Shear.xbeg(irad)
                     End If
                     ' The moment section is shifted 0.9d into the span, e.g. d = 0.45 gives 0.405
                     ' m.
-                    Mcentrumlinje = V + 0.9 * d     'X=0 är vid vänster ändplan
+                    Mcentrumlinje = X + 0.9 * d     'X=0 är vid vänster ändplan
                 Else
                     d = h - .AsSection.DokRight()
                     If LSTOK = "J" Then
-                        V = .Shear.xbeg(irad)
+                        X = .Shear.xbeg(irad)
                     Else
-                        V = .Shear.xend(irad)
+                        X = .Shear.xend(irad)
                     End If
-                    Mcentrumlinje = V - 0.9 * d     'X=0 är vid vänster ändplan
+                    Mcentrumlinje = X - 0.9 * d     'X=0 är vid vänster ändplan
                 End If
 
 
                 ' The third output is the normal force and the fifth the moment, as in MXSNITT;
-                ' MEd and Mfl follow that order.
-                Call clsFrame.SectionForces.NVMX(KDB, V, MEd, Ned, Mfl)
+                ' NEd and MEd follow that order.
+                Call clsFrame.SectionForces.NVMX(KDB, X, NEd, VEd, MEd)
 
                 AsBottom.d = d
                 ' The top area is used when the moment is negative.
-                If Mfl < 0 Then
+                If MEd < 0 Then
                     AsBottom.Area = .Curtailment.AsoOk(Mcentrumlinje)
                 Else
                     AsBottom.Area = .Curtailment.AsoUk(Mcentrumlinje)
@@ -1023,7 +1019,7 @@ Public Class clsCalc
                 .Stirrup.SkarPerBygel = synolorApp.Construction.Arm.Shear.SkarPerBygel
                 ' Forces are divided by 1000 for the section routine, and the fourth NVMX output
                 ' is passed as an absolute value.
-                FMtxt = .ShearDesign(MEd * 0.001F, Mfl * 0.001F, Math.Abs(Ned * 0.001F), h, bw, Nexc, alpha, TETAgrad)
+                FMtxt = .ShearDesign(NEd * 0.001F, MEd * 0.001F, Math.Abs(VEd * 0.001F), h, bw, Nexc, alpha, TETAgrad)
 
                 If FMtxt = enumAsvFmStatusCode.LTB Then
                     ' Shows a modal message; the loop still continues and saves this segment.
@@ -1033,7 +1029,7 @@ Public Class clsCalc
 
             With synolorApp.Construction.Arm.Shear
                 ' Capacities are multiplied back by 1000 (division by 0.001).
-                .save(irad, LEFT, V, d, Ned, DimULS.ShearData.Vrdc / 0.001F, DimULS.ShearData.Vrds / 0.001F, alpha,
+                .save(irad, LEFT, X, d, VEd, DimULS.ShearData.Vrdc / 0.001F, DimULS.ShearData.Vrds / 0.001F, alpha,
                                 TETAgrad, DimULS.Stirrup.Area, DimULS.Stirrup.SkarPerBygel, DimULS.Stirrup.space)
                 ' Stirrup areas of 1e-6 or less are not added.
                 If DimULS.Stirrup.Area > 0.000001 Then
@@ -1052,52 +1048,52 @@ Public Class clsCalc
                       ByRef NSEGM As Integer)
 
         Dim segmbr As Integer = 30
-        Dim mbr1 As Single, xbr1 As Single, xbr2 As Single, FbrP1 As Single
+        Dim QZV1 As Single, XS As Single, DL As Single, VV1 As Single
         Dim CrvbrP1(4) As Single
-        Dim Pbr1 As Single
-        Dim mbr2 As Single, xbr3 As Single, xbr4 As Single, FbrP2 As Single
+        Dim MP1 As Single
+        Dim QZV2 As Single, QZH1 As Single, QZH2 As Single, VV2 As Single
         Dim CrvbrP2(4) As Single
-        Dim Pbr2 As Single
+        Dim MP2 As Single
         Dim Kbr1 As Single, kbr2 As Single
         Dim dum As Single
 
         Dim tol As Single = 0.05
         Dim diffbr As Single = 2
         Dim xcof As Single
-        Dim ModXbr As Single, xDiffBr As Single, xBrDiff As Single
+        Dim ModXbr As Single, DiffMin As Single, Diff As Single
         For segm = 1 To NSEGM
             For k = 1 To NKurvor - 1
-                clsFrame.SectionForces.load(k, segm, xbr1, xbr2, dum, FbrP1, CrvbrP1(1), dum, dum, mbr1, xbr3, dum, dum, Pbr1)
-                CrvbrP1(2) = FbrP1
-                CrvbrP1(3) = -mbr1 / 2.0
+                clsFrame.SectionForces.load(k, segm, XS, DL, dum, VV1, CrvbrP1(1), dum, dum, QZV1, QZH1, dum, dum, MP1)
+                CrvbrP1(2) = VV1
+                CrvbrP1(3) = -QZV1 / 2.0
                 ' Cubic moment coefficients of curve k over the segment, evaluated by YPOLY with
                 ' degree 3.
-                CrvbrP1(4) = -(xbr3 - mbr1) / (6 * xbr2)
+                CrvbrP1(4) = -(QZH1 - QZV1) / (6 * DL)
                 ' Mean slope over the segment.
-                Kbr1 = (synolorMath.YPOLY(xbr2, CrvbrP1, 3) - CrvbrP1(1)) / xbr2
+                Kbr1 = (synolorMath.YPOLY(DL, CrvbrP1, 3) - CrvbrP1(1)) / DL
                 For k1 = k + 1 To NKurvor
-                    clsFrame.SectionForces.load(k1, segm, xbr1, xbr2, dum, FbrP2, CrvbrP2(1), dum, dum, mbr2, xbr4, dum, dum, Pbr2)
-                    CrvbrP2(2) = FbrP2
-                    CrvbrP2(3) = -mbr2 / 2.0
-                    CrvbrP2(4) = -(xbr4 - mbr2) / (6 * xbr2)
-                    kbr2 = (synolorMath.YPOLY(xbr2, CrvbrP2, 3) - CrvbrP2(1)) / xbr2
+                    clsFrame.SectionForces.load(k1, segm, XS, DL, dum, VV2, CrvbrP2(1), dum, dum, QZV2, QZH2, dum, dum, MP2)
+                    CrvbrP2(2) = VV2
+                    CrvbrP2(3) = -QZV2 / 2.0
+                    CrvbrP2(4) = -(QZH2 - QZV2) / (6 * DL)
+                    kbr2 = (synolorMath.YPOLY(DL, CrvbrP2, 3) - CrvbrP2(1)) / DL
                     ' Only pairs whose mean slopes differ by more than diffbr = 2 are searched.
                     If Math.Abs(kbr2 - Kbr1) > diffbr Then
-                        xDiffBr = 1000000
-                        ' Samples at steps of xbr2/29 and keeps the point where the two curves
+                        DiffMin = 1000000
+                        ' Samples at steps of DL/29 and keeps the point where the two curves
                         ' differ least.
                         For i1 = 0 To segmbr - 1
-                            xcof = xbr2 * i1 / (segmbr - 1)
-                            xBrDiff = Math.Abs(synolorMath.YPOLY(xcof, CrvbrP1, 3) - synolorMath.YPOLY(xcof, CrvbrP2, 3))
-                            If xBrDiff < xDiffBr Then
-                                xDiffBr = xBrDiff
+                            xcof = DL * i1 / (segmbr - 1)
+                            Diff = Math.Abs(synolorMath.YPOLY(xcof, CrvbrP1, 3) - synolorMath.YPOLY(xcof, CrvbrP2, 3))
+                            If Diff < DiffMin Then
+                                DiffMin = Diff
                                 ModXbr = xcof
                             End If
                         Next i1
                         ' The point is accepted only if the curves come within tol = 0.05 of each
                         ' other and it lies strictly inside the member.
-                        If xDiffBr < tol And xbr1 + ModXbr < LENGD And xbr1 + ModXbr > 0 Then
-                            clsFrame.SectionForces.ForceKrd.Add(xbr1 + ModXbr, "E")
+                        If DiffMin < tol And XS + ModXbr < LENGD And XS + ModXbr > 0 Then
+                            clsFrame.SectionForces.ForceKrd.Add(XS + ModXbr, "E")
                         End If
 
                     End If

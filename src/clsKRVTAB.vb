@@ -7,12 +7,12 @@ Public Class clsKRVTAB
     Public Shared iKurvaminMf As Integer
 
     ''' <summary>
-    ''' OKUK 1 is the top edge, where side 1 and the other side get separate curves. The bottom edge
+    ''' On the top edge the left side and the other side get separate curves. The bottom edge
     ''' uses iKurvamaxMf whatever ISID is.
     ''' </summary>
     Public Shared Function KRVTAB(ByRef OKUK As Integer, ByRef ISID As Integer) As Integer
-        If OKUK = 1 Then
-            If ISID = 1 Then
+        If OKUK = enumEdge.top Then
+            If ISID = enumSide.Left Then
                 KRVTAB = iKurvaminMv
             Else
                 KRVTAB = iKurvaminMh

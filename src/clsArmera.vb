@@ -28,7 +28,7 @@ Public Class clsArmera
 
     'Metoder---------------------------------------------------------------
 
-    Private Sub Class_Initialize_Renamed()
+    Private Sub Class_Initialize()
         AvkortningOKVanster = New clsAvkortning
         AvkortningOKHoger = New clsAvkortning
         AvkortningUK = New clsAvkortning
@@ -60,10 +60,10 @@ Public Class clsArmera
 
     Public Sub New()
         MyBase.New()
-        ' These are created before Class_Initialize_Renamed runs, because it assigns their Value.
+        ' These are created before Class_Initialize runs, because it assigns their Value.
         VisaArmering = New clsCheckJN
         VisaNedbojning = New clsCheckJN
-        Class_Initialize_Renamed()
+        Class_Initialize()
     End Sub
 
     ''' <summary>

@@ -127,7 +127,7 @@ Public Class clsAsSection
         End If
     End Sub
     ''' <summary>
-    ''' Save via efsies anvanda datalistmflikt nr 1,2,3. Anvands av 91 Grasinformation
+    ''' Saves section NR with the bars per layer as lists; they are stored from index 1.
     ''' </summary>
     ''' <param name="NR"></param>
     ''' <param name="NEd"></param>
@@ -177,7 +177,7 @@ Public Class clsAsSection
     ''' saved.
     ''' </summary>
     Public Function Dmitt() As Single
-        Dim k, m, d As Single, key As structKey, data As New structData
+        Dim d As Single, key As structKey, data As New structData
         key.STANG = stang
         key.NR = 2
         If list.TryGetValue(key, data) Then
@@ -192,7 +192,7 @@ Public Class clsAsSection
     ''' Top effective depth of section 1, or 0 if it has not been saved.
     ''' </summary>
     Public Function DokLeft() As Single
-        Dim k, m, d As Single, key As structKey, data As New structData
+        Dim d As Single, key As structKey, data As New structData
         key.STANG = stang
         key.NR = 1
         If list.TryGetValue(key, data) Then
@@ -207,7 +207,7 @@ Public Class clsAsSection
     ''' Top effective depth of section 3, or 0 if it has not been saved.
     ''' </summary>
     Public Function DokRight() As Single
-        Dim k, m, d As Single, key As structKey, data As New structData
+        Dim d As Single, key As structKey, data As New structData
         key.STANG = stang
         key.NR = 3
         If list.TryGetValue(key, data) Then

@@ -73,7 +73,6 @@ Public Class clsAsShear
     ''' </summary>
     Function xsegmcount() As Integer
         Dim key As xkrdkey
-        Dim l As New List(Of Single)
         key.Stang = stang : key.nr = 0
         While xkrd.ContainsKey(key)
             key.nr += 1
@@ -245,9 +244,8 @@ Public Class clsAsShear
     Sub Report(ByRef BALK As Boolean, ByRef LENGD As Single)
         Dim bReport As Boolean
         Dim SEG As New List(Of Integer)
-        Dim TBEG, TEND, Kraft As Single
-        Dim SPACE As Integer
-        Dim VD As Single
+        Dim TBEG, TEND As Single
+        Dim Antal As Integer
         With synolorApp.Doc
             Dim szFormat() As String = { _
                 "Skjuvarmering enligt..........................................@", _
@@ -291,14 +289,14 @@ Public Class clsAsShear
                     Dim data As structAsShearData = load(K)
                     ' A spacing of zero or less prints a count of 0 instead of dividing.
                     If data.SPACE > 0 Then
-                        SPACE = synolorMath.nint((TEND - TBEG) / data.SPACE + 0.49)
-                    Else : SPACE = 0
+                        Antal = synolorMath.nint((TEND - TBEG) / data.SPACE + 0.49)
+                    Else : Antal = 0
                     End If
                     ' Teta, fi, alpha and legs per stirrup are printed from this class's
                     ' properties, not from the values stored for each segment. The spacing is
                     ' printed in mm.
                     .AddWrite(New String() {"F6.2", "F6.2", "F6.2", "F7.1", "F7.1", "F7.1", "F5.1", "F4.0", "F7.2", "F6.0", "I7"}, _
-                                             New Object() {TBEG, TEND, data.X, data.VEd, TetaDeg, data.VRdc, fiby * 1000, Alpha, SkarPerBygel, Round(data.SPACE * 1000), SPACE})
+                                             New Object() {TBEG, TEND, data.X, data.VEd, TetaDeg, data.VRdc, fiby * 1000, Alpha, SkarPerBygel, Round(data.SPACE * 1000), Antal})
                 Next
                 .EndTable()
             End If

@@ -46,7 +46,7 @@ Public Class clsGraphicsBeam
                 xstart = CInt(xstart + xwindow * 0.1)
 
                 If synolorApp.Construction.Arm.Curtailment.Valid Then
-                    RitaCurtalimentDiagram(xwindow, zwindow, xstart, zstart, scale, drawObjects)
+                    RitaCurtailmentDiagram(xwindow, zwindow, xstart, zstart, scale, drawObjects)
                 End If
 
                 If synolorApp.Construction.Arm.Shear.Valid Then
@@ -89,7 +89,7 @@ Public Class clsGraphicsBeam
                         xstart = CInt(xstart + xwindow * 0.1)
 
                         If synolorApp.Construction.Arm.Curtailment.Valid Then
-                            RitaCurtalimentDiagram(xwindow, zwindow, xstart, zstart, scale, drawObjects)
+                            RitaCurtailmentDiagram(xwindow, zwindow, xstart, zstart, scale, drawObjects)
                         End If
 
                         If synolorApp.Construction.Arm.Shear.Valid Then
@@ -172,7 +172,6 @@ Public Class clsGraphicsBeam
             ' value plus the number of spans.
             iFalt += 1
 
-            newobject = Nothing
             newobject = New clsDrawObject
 
             With newobject
@@ -191,7 +190,6 @@ Public Class clsGraphicsBeam
             ' A Limtra beam gets one fill object. Otherwise the top and bottom flanges are added
             ' separately, each only when its thickness is above zero.
             If synolorApp.Construction.Limtra Then ' Fyllning
-                newobject = Nothing
                 newobject = New clsDrawObject
 
                 With newobject
@@ -208,7 +206,6 @@ Public Class clsGraphicsBeam
                 drawObjects.Add(newobject)
             Else
                 If synolorApp.Construction.Section.tftop > 0 Then ' Upp  fyllning
-                    newobject = Nothing
                     newobject = New clsDrawObject
 
                     With newobject
@@ -226,7 +223,6 @@ Public Class clsGraphicsBeam
                 End If
 
                 If synolorApp.Construction.Section.tfbottom > 0 Then ' Nederätande fyllning
-                    newobject = Nothing
                     newobject = New clsDrawObject
 
                     With newobject
@@ -285,7 +281,6 @@ Public Class clsGraphicsBeam
 
         For Each nod As clsNode In clsNodeFile.List
 
-            newobject = Nothing
             newobject = New clsDrawObject
 
             With newobject
@@ -306,7 +301,7 @@ Public Class clsGraphicsBeam
 
     End Sub
 
-    Private Sub RitaCurtaliment(xwindow As Integer, zwindow As Integer, xstart As Integer, zstart As Integer, xyscalegeom As Single, drawObjects As List(Of clsDrawObject))
+    Private Sub RitaCurtailment(xwindow As Integer, zwindow As Integer, xstart As Integer, zstart As Integer, xyscalegeom As Single, drawObjects As List(Of clsDrawObject))
 
 
         Dim newobject As clsDrawObject
@@ -331,7 +326,6 @@ Public Class clsGraphicsBeam
         skalan.Define(zwindow * 0.5, eArmNed)
 
         For Each eArmPart In eArmGraphics
-            newobject = Nothing
             newobject = New clsDrawObject
 
             With newobject
@@ -393,7 +387,6 @@ Public Class clsGraphicsBeam
 
         For Each stirrup As clsAsStirrup In eGraphics
 
-            newobject = Nothing
             newobject = New clsDrawObject
 
             With newobject
@@ -420,7 +413,7 @@ Public Class clsGraphicsBeam
 
     End Sub
 
-    Private Sub RitaCurtalimentDiagram(xwindow As Integer, zwindow As Integer, xstart As Integer, zstart As Integer,
+    Private Sub RitaCurtailmentDiagram(xwindow As Integer, zwindow As Integer, xstart As Integer, zstart As Integer,
                                        scale As Single, drawObjects As List(Of clsDrawObject))
 
 
@@ -428,7 +421,7 @@ Public Class clsGraphicsBeam
 
         ' RitaBalk fills ifalt, which RitaBalkMattLinje then uses as the Id. Keep the call to
         ' RitaBalk before the call to RitaBalkMattLinje.
-        RitaCurtaliment(xwindow, zwindow, xstart, zstart, scale, drawObjects)
+        RitaCurtailment(xwindow, zwindow, xstart, zstart, scale, drawObjects)
         RitaBalk(xwindow, zwindow, xstart, zstart, scale, drawObjects, ifalt)
         RitaBalkMattLinje(ifalt, xwindow, zwindow, xstart, zstart, scale, drawObjects)
         RitaBalkUpplag(xwindow, zwindow, xstart, zstart, scale, drawObjects)

@@ -146,16 +146,16 @@ Public MustInherit Class clsGraphicsBeam_bas
 
         ' One line per member and curve; a force line is closed to the axis at the member's ends.
         Dim xMin, xMax, vMin, vMax As Single
-        Dim bSlut As Boolean = typ <> enumDiagramTyp.enedbojning
+        Dim bSluten As Boolean = typ <> enumDiagramTyp.enedbojning
         For j As Integer = 0 To kurvor.Count - 1
             Dim p As New List(Of PointF)
-            If bSlut Then p.Add(New PointF(xs(j)(0) * scale, 0))
+            If bSluten Then p.Add(New PointF(xs(j)(0) * scale, 0))
             For k As Integer = 0 To xs(j).Length - 1
                 p.Add(New PointF(xs(j)(k) * scale, tecken * kurvor(j)(k) * skalan.Skala))
                 If kurvor(j)(k) > vMax Then vMax = kurvor(j)(k) : xMax = xs(j)(k)
                 If kurvor(j)(k) < vMin Then vMin = kurvor(j)(k) : xMin = xs(j)(k)
             Next
-            If bSlut Then p.Add(New PointF(xs(j)(xs(j).Length - 1) * scale, 0))
+            If bSluten Then p.Add(New PointF(xs(j)(xs(j).Length - 1) * scale, 0))
             o = NyttObjekt(x0, 0, z0, 0)
             o.LineColour = farg
             o.Polylinje(p.ToArray, False)
@@ -180,7 +180,7 @@ Public MustInherit Class clsGraphicsBeam_bas
     ''' node, along the axis), kurvor the moment (kNm), shear (kN) or deflection (m) there.
     ''' </summary>
     Private Sub LasKurvor(ByVal typ As enumDiagramTyp, ByVal xs As List(Of Single()), ByVal kurvor As List(Of Single()))
-        Dim I1, I2, NoKurvor, NSEGM As Integer
+        Dim I1, I2, NoKurvor As Integer
         Dim a, N, V, M As Single
         Dim typx As String = ""
         Dim nodx As List(Of Single) = synolorApp.Construction.NodeList.GetNodeXCoords()
@@ -202,7 +202,7 @@ Public MustInherit Class clsGraphicsBeam_bas
         End If
 
         For NSTANG As Integer = 1 To antalStang
-            NSEGM = basLAST13.Snittkrafter(NSTANG, If(bNedb, clsLoadCombFile.SLS_base_1, clsLoadCombFile.ULS_base_1), NoKurvor, I1, I2, L(NSTANG))
+            basLAST13.Snittkrafter(NSTANG, If(bNedb, clsLoadCombFile.SLS_base_1, clsLoadCombFile.ULS_base_1), NoKurvor, I1, I2, L(NSTANG))
             With clsFrame.SectionForces
 
                 ' Even samples, and 1 mm either side of each load point for the steps there.

@@ -39,17 +39,17 @@ Public Class dlgFackDim
         cmbAvkortningOKVanster.Items.Clear()
         ' Items are inserted in list order, so a combo index equals the matching Lista.Index. When
         ' Antal is 0 the loop runs from 0 to -1 and adds nothing.
-        For i = 0 To CShort(synolorApp.Construction.Armera.AvkortningOKVanster.Lista.Antal - 1)
+        For i = 0 To synolorApp.Construction.Armera.AvkortningOKVanster.Lista.Antal - 1
             Call cmbAvkortningOKVanster.Items.Insert(i, synolorApp.Construction.Armera.AvkortningOKVanster.Lista.Item(i))
         Next
 
         cmbAvkortningUK.Items.Clear()
-        For i = 0 To CShort(synolorApp.Construction.Armera.AvkortningUK.Lista.Antal - 1)
+        For i = 0 To synolorApp.Construction.Armera.AvkortningUK.Lista.Antal - 1
             Call cmbAvkortningUK.Items.Insert(i, synolorApp.Construction.Armera.AvkortningUK.Lista.Item(i))
         Next
 
         cmbAvkortningOKHoger.Items.Clear()
-        For i = 0 To CShort(synolorApp.Construction.Armera.AvkortningOKHoger.Lista.Antal - 1)
+        For i = 0 To synolorApp.Construction.Armera.AvkortningOKHoger.Lista.Antal - 1
             Call cmbAvkortningOKHoger.Items.Insert(i, synolorApp.Construction.Armera.AvkortningOKHoger.Lista.Item(i))
         Next
 
@@ -126,10 +126,10 @@ Public Class dlgFackDim
         edtAlphaBygel.Text = synolorApp.Construction.Parametrar.AlphaBygel.Validate(edtAlphaBygel.Text, e.Cancel)
     End Sub
     ''' <summary>
-    ''' Despite its name, this runs on Validating, so the choice is stored only when focus leaves
-    ''' the combo. The +1 converts the zero-based index to ULS_base_1.
+    ''' The choice is stored only when focus leaves the combo. The +1 converts the zero-based index
+    ''' to ULS_base_1.
     ''' </summary>
-    Private Sub cmbLastKombULS_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbLastKombULS.Validating
+    Private Sub cmbLastKombULS_Validating(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbLastKombULS.Validating
         clsLoadCombFile.ULS_base_1 = cmbLastKombULS.SelectedIndex + 1
     End Sub
 

@@ -36,21 +36,22 @@ Module basLAST13
     End Sub
 
     ''' <summary>
-    ''' True when span j carries the variable load in curve K for member n: all spans with one
-    ''' curve; 1 minMf the spans an odd number away, 2 maxMf member n and every second span from
-    ''' it; 3 minMv and 4 minMh the two spans beside the support, then every second span outwards.
+    ''' True when span j carries the variable load in curve K for member NSTANG: all spans with one
+    ''' curve; 1 minMf the spans an odd number away, 2 maxMf member NSTANG and every second span
+    ''' from it; 3 minMv and 4 minMh the two spans beside the support, then every second span
+    ''' outwards.
     ''' </summary>
-    Private Function Belastad(ByVal NoKurvor As Integer, ByVal K As Integer, ByVal n As Integer, ByVal j As Integer) As Boolean
+    Private Function Belastad(ByVal NoKurvor As Integer, ByVal K As Integer, ByVal NSTANG As Integer, ByVal j As Integer) As Boolean
         If NoKurvor = 1 Then Return True
         Select Case K
             Case 1
-                Return Math.Abs(j - n) Mod 2 = 1
+                Return Math.Abs(j - NSTANG) Mod 2 = 1
             Case 2
-                Return Math.Abs(j - n) Mod 2 = 0
+                Return Math.Abs(j - NSTANG) Mod 2 = 0
             Case 3
-                Return If(j >= n, (j - n) Mod 2 = 0, (n - 1 - j) Mod 2 = 0)
+                Return If(j >= NSTANG, (j - NSTANG) Mod 2 = 0, (NSTANG - 1 - j) Mod 2 = 0)
             Case Else
-                Return If(j > n, (j - n - 1) Mod 2 = 0, (n - j) Mod 2 = 0)
+                Return If(j > NSTANG, (j - NSTANG - 1) Mod 2 = 0, (NSTANG - j) Mod 2 = 0)
         End Select
     End Function
 

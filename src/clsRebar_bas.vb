@@ -37,9 +37,9 @@ Public Class clsRebar_bas
             End If
         Next
         If siffror = "" Then Return 0
-        Dim f As Single = CSng(Val(siffror))
-        If f < 100 Then f *= 10
-        Return f
+        Dim fyk As Single = CSng(Val(siffror))
+        If fyk < 100 Then fyk *= 10
+        Return fyk
     End Function
 
 End Class

@@ -28,7 +28,7 @@ Public Class clsSectionConcreteSLS
     ' Cracked transformed section of stage II: area, centroid depth and second moment.
     Private m_AII As Double
     Private m_zII As Double
-    Private m_III As Double
+    Private m_IyII As Double
 
     ''' <summary>Ec,eff in MPa (Concrete.Ecm is in MPa).</summary>
     Private ReadOnly Property Eceff As Double
@@ -154,13 +154,13 @@ Public Class clsSectionConcreteSLS
         CrackedSection(s, x, zN, F, Mx, S0, S1, S2)
         m_AII = S0
         m_zII = S1 / S0
-        m_III = S2 - S0 * m_zII ^ 2
-        StdII.Iyid = CSng(m_III)
+        m_IyII = S2 - S0 * m_zII ^ 2
+        StdII.Iyid = CSng(m_IyII)
         ' Strain of the load at a depth: N/(E·A) + Mc·(d − zII)/(E·I).
         Dim Mc As Double = M + N * (zN - m_zII)
         Dim sig As Double = Single.MinValue
         For Each r As clsRebar In {AsTop, AsBottom}
-            If r.Area > 0 Then sig = Math.Max(sig, Es * (N / m_AII + Mc * (r.d - m_zII) / m_III) / Eceff)
+            If r.Area > 0 Then sig = Math.Max(sig, Es * (N / m_AII + Mc * (r.d - m_zII) / m_IyII) / Eceff)
         Next
         StdII.Sigmast = CSng(Math.Max(sig, 0))
     End Sub
@@ -186,7 +186,7 @@ Public Class clsSectionConcreteSLS
     ''' <summary>Curvature in stage II, the cracked section for this N and M.</summary>
     Public Function KII(ByVal N As Single, ByVal M As Single, ByVal h As Single, ByVal Nexc As Single) As Single
         StdIICalc(N, M, h, Nexc)
-        Return Curvature(N, M, Nexc, m_zII, m_III)
+        Return Curvature(N, M, Nexc, m_zII, m_IyII)
     End Function
 
     ''' <summary>
